@@ -1,0 +1,679 @@
+Option Explicit On
+Imports System.Drawing
+Imports System.Drawing.Printing
+Imports System.Threading
+Imports System.IO.Ports
+
+
+Partial Public Class frmMain
+    Inherits System.Windows.Forms.Form
+
+#Region "Variables"
+
+    Dim lastcolor As Boolean
+    Dim OledStack As Byte
+    Dim OledColor As Byte
+#End Region
+
+#Region "EEPROM Read/Write"
+
+    ''' <summary>
+    ''' Reads addresses 0-147 one at a time into the form, logs each value to Msgs, then reads the
+    ''' firmware version and product ID.
+    ''' </summary>
+    Private Sub btnReadEEPROM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadEEPROM.Click
+        If (IsProductSelected() = False) Then Return
+
+        Dim fromPC(256) As String
+        Dim RegisterString As String
+        Dim registerLoopVariable, vgnArrayIndex, gammaArrayIndex As Integer
+        Dim tempByte As Byte
+        If SerialPort1.IsOpen = False Then SerialPort1.Open()
+        DisableBtns()
+        gbx2.Enabled = True
+        vgnArrayIndex = 0
+        gammaArrayIndex = 0
+        txtBoxArray(0).Text = "00"
+        ' The lot box starts as "L2" and the six lot characters are appended after it.
+        txtNumLot.Text = "L2"
+        txtNumWafer.Text = ""
+        txtNumSerial.Text = ""
+        ' Address layout: 0-4 serial, 5-10 lot, 11-14 wafer, 15 reserved, 16-81 register defaults,
+        ' 83-84 FPGA, 85-116 VGN, 117-132 gamma, 137 month, 138 day, 139-140 year, 142-143 slope,
+        ' 144-145 intercept; the other addresses in this range match no branch and are not read.
+        For registerLoopVariable = 0 To 147
+            ' Address 0 is read once more here and the result discarded, before the read on the
+            ' next line that is kept.
+            If (registerLoopVariable = 0) Then Chr(ReadOLEDSerial(registerLoopVariable))
+            If registerLoopVariable < 5 Then
+                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+                txtNumSerial.Text &= RegisterString
+                fromPC(registerLoopVariable) = Asc(RegisterString)
+                Msgs.Text &= registerLoopVariable & "  SN: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+            End If
+            If registerLoopVariable > 4 And registerLoopVariable < 11 Then
+                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+                txtNumLot.Text &= RegisterString
+                fromPC(registerLoopVariable) = Asc(RegisterString)
+                Msgs.Text &= registerLoopVariable & "  LOT: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+            End If
+            If registerLoopVariable > 10 And registerLoopVariable < 15 Then
+                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+                txtNumWafer.Text &= RegisterString
+                fromPC(registerLoopVariable) = Asc(RegisterString)
+                Msgs.Text &= registerLoopVariable & "  WAFER: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+            End If
+            If registerLoopVariable = 15 Then
+                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                fromPC(registerLoopVariable) = RegisterString
+                Msgs.Text &= registerLoopVariable & "  RESV: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+            End If
+
+            If registerLoopVariable > 15 And registerLoopVariable < 82 Then
+                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                txtBoxArray(registerLoopVariable - 16).Text = RegisterString
+                txtBoxChangeBackColor(registerLoopVariable - 16)
+                fromPC(registerLoopVariable) = RegisterString
+
+
+                Msgs.Text &= registerLoopVariable & ": " & modDefaultRegisters.DefaultRegNames(registerLoopVariable - 16) & ": " & RegisterString & ",  " & vbCr & vbLf
+            End If
+
+            If (registerLoopVariable > 82 And registerLoopVariable < 85) Then
+                RegisterString = Hex2Dec(ReadOLEDEEPROM(registerLoopVariable))
+                fromPC(registerLoopVariable) = RegisterString
+                ' Addresses 83 and 84 land in FPGA boxes 2 and 3.
+                txtBoxFPGAArray(registerLoopVariable - 81).Text = RegisterString
+                Msgs.Text &= registerLoopVariable & "  FPGA, " & RegisterString & vbCr & vbLf
+            End If
+
+            If (registerLoopVariable > 84 And registerLoopVariable < 117) Then
+                If (registerLoopVariable = 85) Then vgnArrayIndex = 0
+                ' The odd address holds the high byte, kept in tempByte until the even address
+                ' after it supplies the low byte, e.g. 04 then 00 gives 4 * 256 + 0 = 1024.
+                If (registerLoopVariable Mod 2 = 1) Then ' for odd numbered registers (even indexed)
+                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                    fromPC(registerLoopVariable) = CStr(tempByte)
+                Else
+                    RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                    ' The range holds 16 values but only the first 8 have boxes; later even
+                    ' addresses are logged and not shown.
+                    If (vgnArrayIndex < 8) Then
+                        txtBoxVGNArray(vgnArrayIndex).Text = CStr(tempByte * 256 + Hex2Dec(RegisterString))
+                        vgnArrayIndex += 1
+                    End If
+                    fromPC(registerLoopVariable) = RegisterString
+                End If
+                Msgs.Text &= registerLoopVariable & "  VGN: " & fromPC(registerLoopVariable) & ",  " & vbCr & vbLf
+            End If
+
+            If (registerLoopVariable > 116 And registerLoopVariable < 133) Then
+                ' vgnArrayIndex is reused as a step counter, reset at 117 so that even counts
+                ' (117, 119, ...) read the high byte and odd counts the low byte.
+                If (registerLoopVariable = 117) Then vgnArrayIndex = 0
+                If ((vgnArrayIndex Mod 2) = 1) Then
+                    RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                    ' tempByte still holds the high byte read at the previous address.
+                    txtBoxGammaArray(gammaArrayIndex).Text = CStr(tempByte * 256 + Hex2Dec(RegisterString))
+                    gammaArrayIndex += 1
+                    fromPC(registerLoopVariable) = RegisterString
+                Else
+                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                    fromPC(registerLoopVariable) = CStr(tempByte)
+                End If
+                vgnArrayIndex += 1
+                Msgs.Text &= registerLoopVariable & "  GAMMA: " & fromPC(registerLoopVariable) & ",  " & vbCr & vbLf
+            End If
+
+            If (registerLoopVariable = 137) Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & " MONTH: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf registerLoopVariable = 138 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & "  DAY: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf registerLoopVariable > 138 And registerLoopVariable < 141 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & "  YEAR: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf registerLoopVariable > 141 And registerLoopVariable < 144 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & "  SLOPE: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf registerLoopVariable = 144 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf registerLoopVariable = 145 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
+                fromPC(registerLoopVariable) = CStr(tempByte)
+                Msgs.Text &= registerLoopVariable & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            End If
+            ' DoEvents after each address keeps the form repainting during the long read.
+            Application.DoEvents()
+        Next
+
+        FWverBtn_Click(Nothing, Nothing)
+        Try
+            ' A failed read of address 255 is swallowed and leaves the product ID as it was.
+            AssignProductIDToTextBox(Hex2Dec(ReadOLEDEEPROM(255)))
+        Catch ex As Exception
+
+        End Try
+
+
+        ' Scan direction and the fail-code flag are reset after every completed EEPROM read.
+        ScanDirection = 0
+        FlagFailCodeEntered = False
+        EnableBtns()
+
+    End Sub
+
+    ''' <summary>
+    ''' Each check only shows a message; nothing is corrected and the caller is not stopped.
+    ''' </summary>
+    Private Sub checkValidSerialInfo()
+
+        If (txtNumLot.Text.Length <> 6) Then MessageBox.Show("Lot # is incorrect, return unit to displaycheck station")
+
+        If (txtNumWafer.Text.Length <> 4) Then MessageBox.Show("Wafer # is incorrect, return unit to displaycheck station")
+
+        If (txtNumSerial.Text.Length <> 5) Then MessageBox.Show("Serial # is incorrect, return unit to displaycheck station")
+
+    End Sub
+
+    Private Sub txtBoxChangeBackColor(ByVal i As Integer)
+        ' Boxes are coloured Aqua or GreenYellow by lastcolor, which flips only when index 66 is
+        ' coloured, so successive passes that reach 66 alternate colours.
+        If Not lastcolor Then
+            txtBoxArray(i).BackColor = Color.Aqua
+        ElseIf lastcolor Then
+            txtBoxArray(i).BackColor = Color.GreenYellow
+        End If
+        If i = 66 Then
+            If Not lastcolor Then
+                lastcolor = True
+            Else
+                lastcolor = False
+            End If
+        End If
+
+    End Sub
+
+    ''' <summary>
+    ''' Writes the form's values back address by address, stamps today's date, colour and stack,
+    ''' then sends the save command.
+    ''' </summary>
+    Private Sub EEPROMWrite()
+        Dim registerLoopVariable As Byte
+        Dim CmdByte As Byte = 0
+        Dim ByteArray(9) As Byte
+
+        If SerialPort1.IsOpen = False Then SerialPort1.Open()
+
+        ' Upper-casing first means the characters written are the upper-case forms shown in the
+        ' boxes.
+        txtNumSerial.Text = UCase(txtNumSerial.Text)
+        txtNumLot.Text = UCase(txtNumLot.Text)
+        txtNumWafer.Text = UCase(txtNumWafer.Text)
+        Application.DoEvents()
+        'set LED mode
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("p")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 0
+        ByteArray(4) = 0
+        ByteArray(5) = 0
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        ' Every command waits for RxString to contain "0A 0D", the hex text of the LF CR pair that
+        ' ends each frame; only this first wait gives up, once _100msCounter passes 12, and the
+        ' later waits check no counter.
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+            ' Returning here skips every write and the save, so the module is left unchanged when
+            ' the LED-mode command gets no reply.
+            If (_100msCounter > 12) Then Return
+        Loop
+        System.Threading.Thread.Sleep(100)
+
+        'UDP. Serial Information
+        For registerLoopVariable = 0 To 4
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ' Text positions are 1-based, so address 0 takes character 1 and address 4 character
+            ' 5; a shorter serial makes Mid$ return an empty string and Asc raises an error.
+            ByteArray(5) = Asc(Mid$(txtNumSerial.Text, registerLoopVariable + 1, 1))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+        Next
+        'UDP. Lot Information
+        For registerLoopVariable = 5 To 10
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ' The lot box starts with "L2" when filled by the EEPROM read, so address 5 takes
+            ' character 3 and address 10 character 8, skipping that prefix.
+            ByteArray(5) = Asc(Mid$(txtNumLot.Text, registerLoopVariable - 2, 1))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+        Next
+        'UDP. Wafer Information
+        For registerLoopVariable = 11 To 14
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ' Address 11 takes wafer character 1 and address 14 character 4.
+            ByteArray(5) = Asc(Mid$(txtNumWafer.Text, registerLoopVariable - 10, 1))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+        Next
+        'UDP 16->81
+        For registerLoopVariable = 16 To 81
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ByteArray(5) = Hex2Dec(txtBoxArray(registerLoopVariable - 16).Text)
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+        Next
+
+        'FPGA 82->85
+        CmdByte = 0
+        For registerLoopVariable = 82 To 85
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ByteArray(5) = Hex2Dec(txtBoxFPGAArray(CmdByte).Text)
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+
+            CmdByte += 1
+        Next
+
+        '1024-4096. Loop increments by 2...will cause the counter to jump/skip a count
+        'so keep a counter for EEPROM in this for-loop
+        CmdByte = 0
+        ' Each VGN value spans two addresses, high byte at the odd address and low byte at the
+        ' next; Step 2 from 85 to 100 covers 8 values.
+        For registerLoopVariable = 85 To 100 Step 2
+
+            ByteArray(0) = Asc("C")
+            ByteArray(1) = Asc("w")
+            ByteArray(2) = Asc("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ' For 1024 the high byte is Fix(1024 / 256) = 4 and the low byte 1024 Mod 256 = 0; a
+            ' value above 65535 gives a high byte over 255, which does not fit in a Byte.
+            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(CmdByte).Text) / 256))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+
+            ByteArray(0) = Asc("C")
+            ByteArray(1) = Asc("w")
+            ByteArray(2) = Asc("1")
+            ByteArray(3) = registerLoopVariable + 1
+            ByteArray(4) = 0
+            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(CmdByte).Text) Mod 256))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+            CmdByte += 1
+        Next
+        CmdByte = 0
+        '17665-17687. Only up to register 134
+        For registerLoopVariable = 117 To 134 Step 2
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable
+            ByteArray(4) = 0
+            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(CmdByte).Text) / 256))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("w")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = registerLoopVariable + 1
+            ByteArray(4) = 0
+            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(CmdByte).Text) Mod 256))
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+            CmdByte += 1
+        Next
+
+        'Date
+        ' locaiton 137 = 5, 138 = 9, 139 = 20, 140=17,
+        'Month
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 137
+        ByteArray(4) = 0
+        ' The date is written as plain decimal bytes from today's date, month at 137 and day at
+        ' 138.
+        ByteArray(5) = Month(Today)
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+
+        'Day
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 138
+        ByteArray(4) = 0
+        ByteArray(5) = Day(Today)
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+        'Year
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 139
+        ByteArray(4) = 0
+        ' The first two digits of the four-digit year go to 139 and the last two to 140; the
+        ' string converts to a Byte as a decimal number.
+        ByteArray(5) = Strings.Left(CStr(Year(Today)), 2)
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+        'Year
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 140
+        ByteArray(4) = 0
+        ByteArray(5) = Strings.Right(CStr(Year(Today)), 2)
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+        'Color
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 146
+        ByteArray(4) = 0
+        ByteArray(5) = OledColor
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+
+        'Stack
+        ByteArray(0) = AscW("C")
+        ByteArray(1) = AscW("w")
+        ByteArray(2) = AscW("1")
+        ByteArray(3) = 147
+        ByteArray(4) = 0
+        ByteArray(5) = OledStack
+        ByteArray(6) = 0
+        ByteArray(7) = 10
+        ByteArray(8) = 13
+
+        SerialPort1.Write(ByteArray, 0, 9)
+        System.Threading.Thread.Sleep(1)
+        Application.DoEvents()
+        RxString = ""
+        _100msCounter = 0
+        Do While Not RxString.Contains("0A 0D")
+            Application.DoEvents()
+        Loop
+        'Save EEPROM
+        For registerLoopVariable = 0 To 1
+            ByteArray(0) = AscW("C")
+            ByteArray(1) = AscW("q")
+            ByteArray(2) = AscW("1")
+            ByteArray(3) = 0
+            ByteArray(4) = 0
+            ByteArray(5) = 0
+            ByteArray(6) = 0
+            ByteArray(7) = 10
+            ByteArray(8) = 13
+
+            SerialPort1.Write(ByteArray, 0, 9)
+            System.Threading.Thread.Sleep(1)
+            Application.DoEvents()
+            RxString = ""
+            _100msCounter = 0
+            Do While Not RxString.Contains("0A 0D")
+                Application.DoEvents()
+            Loop
+        Next
+    End Sub
+
+#End Region
+
+#Region "DUT Read"
+    ''' <summary>
+    ''' Reads the live registers for the selected product into the boxes, then brightness, firmware
+    ''' version and correction factor.
+    ''' </summary>
+    Private Sub btnReadRegisters_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadRegisters.Click
+        Dim registerLoopVariable As Integer
+        If (IsProductSelected() = False) Then Return
+        DisableBtns()
+        txtBoxArray(0).Text = ""
+        If SerialPort1.IsOpen = False Then SerialPort1.Open()
+        'Sends a read query, parses the output, and puts the data into the textbox
+        For registerLoopVariable = 0 To DUTRegistersCount
+
+            Select Case DUT
+                Case "REV2"
+                    ReadRegisterSVGA()
+                    ' REV2 and 3D read every register in one call; pushing the loop variable past
+                    ' DUTRegistersCount ends the For after this single pass.
+                    registerLoopVariable = DUTRegistersCount + 1
+                Case "3D"
+                    If registerLoopVariable = 0 Then ReadVersionSVGA()
+                    ReadRegisterSVGA()
+                    registerLoopVariable = DUTRegistersCount + 1
+                Case "VGA"
+                    ' For per-register products, index 0 is read once extra and discarded before
+                    ' the read kept on the same pass.
+                    If registerLoopVariable = 0 Then ReadRegister(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegister(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+                Case "SXGA"
+                    If registerLoopVariable = 0 Then ReadRegisterSXGA(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegisterSXGA(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+                Case "WUXGA"
+                    If registerLoopVariable = 0 Then ReadRegister(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegister(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+                Case "SXGA096"
+                    If registerLoopVariable = 0 Then ReadRegister(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegister(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+                Case "DSVGA"
+                    If registerLoopVariable = 0 Then ReadRegister(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegister(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+                Case "XGA"
+                    If registerLoopVariable = 0 Then ReadRegister(registerLoopVariable)
+                    txtBoxArray(registerLoopVariable).Text = ReadRegister(registerLoopVariable)
+                    txtBoxChangeBackColor(registerLoopVariable)
+            End Select
+
+
+            ' "FF" in the first three boxes is taken as a failed link; the method re-enables the
+            ' buttons and returns, skipping the brightness, firmware and correction-factor steps.
+            If txtBoxArray(0).Text = "FF" And txtBoxArray(1).Text = "FF" And txtBoxArray(2).Text = "FF" Then
+                MessageBox.Show("Serial communication or device Issue, Confirm a good device is plugged in, then Check cables")
+                Call EnableBtns()
+                Exit Sub
+            End If
+            Threading.Thread.Sleep(1)
+            Application.DoEvents()
+        Next
+        btnReadBRT_Click(Nothing, Nothing)
+
+        FWverBtn_Click(Nothing, Nothing)
+        WriteCorrectionFactor()
+        EnableBtns()
+
+    End Sub
+#End Region
+
+End Class
