@@ -487,7 +487,7 @@ Partial Public Class frmMain
         ByteArray(2) = AscW("1")
         ByteArray(3) = 138
         ByteArray(4) = 0
-        ByteArray(5) = Day(Today)
+        ByteArray(5) = DateAndTime.Day(Today)
         ByteArray(6) = 0
         ByteArray(7) = 10
         ByteArray(8) = 13

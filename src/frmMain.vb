@@ -10,9 +10,6 @@ Partial Public Class frmMain
 
     Dim myPort As Array
 
-    Public Declare Function GetUserName Lib "advapi32.dll" Alias _
-    "GetUserNameA" (ByVal lpBuffer As String, ByRef nsize As Integer) As Integer
-
     Private lblArray() As Label
     Private lblFPGAArray() As Label
     Private lblGammaArray() As Label
