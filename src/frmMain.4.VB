@@ -678,7 +678,7 @@ Partial Public Class frmMain
 
         'Update register values with defaults
 
-        For x = 0 To 57
+        For x = 0 To DUTRegistersCount
             txtBoxArray(x).Text = DefaultRegs(x)
             Application.DoEvents()
         Next x
