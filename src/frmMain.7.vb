@@ -48,7 +48,7 @@ Partial Public Class frmMain
     ''' "NA".
     ''' </summary>
     Function getMESProductInfo(lot_number As String, wafer_number As String, ByRef retrievedStack As String, ByRef retrievedLid As String, ByRef retrievedColor As String) As Integer
-        Dim mesServer As String = "mes-sql.example"
+        Dim mesServer As String = If(Environment.GetEnvironmentVariable("MES_SERVER"), "mes-sql.example")
         Dim mesDB As String = "MES"
         Dim mesTable As String = "E_CS_VIEW_MFDUNIT_DETAILS"
         Dim mesUsername As String = "db_reader"
