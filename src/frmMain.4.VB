@@ -705,11 +705,12 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub tmr100ms_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr100ms.Tick
-        'Serial port timeout counter inc every 100ms
+        'Serial port timeout counters inc every 100ms
         If (_100msCounter < 1000) Then
             _100msCounter += 1
             Application.DoEvents()
         End If
+        If (_100msCounter1 < 1000) Then _100msCounter1 += 1
 
     End Sub
 

@@ -272,7 +272,7 @@ Partial Public Class frmMain
         SerialPort1.Write(txdat, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        Me._100msCounter = 0 ' //Reset 100 millisecond counter
+        Me._100msCounter1 = 0 ' //Reset 100 millisecond counter
         Do ' //Wait for reply
             Application.DoEvents()
             If (Me._100msCounter1 > 12) Then ' //if time is exceeded
