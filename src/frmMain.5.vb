@@ -31,7 +31,7 @@ Partial Public Class frmMain
         If IsProductSelected() = False Then Exit Sub
 
         Dim Val As Integer
-        Val = scrlBRT2.Value
+        Val = e.NewValue
 
         AccessingSerialPort = True
 
@@ -90,7 +90,7 @@ Partial Public Class frmMain
         If IsProductSelected() = False Then Exit Sub
 
         Dim Val As Integer
-        Val = scrlBRT1.Value
+        Val = e.NewValue
 
         AccessingSerialPort = True
 
