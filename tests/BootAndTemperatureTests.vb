@@ -18,7 +18,7 @@ Public Class BootAndTemperatureTests
     <Fact>
     Public Sub CalibrateWritesTheOffsetThatMakesTempoutReadTheRoomTemperature()
         Using s As New Session()
-            s.OnUi(Sub() s.Form.txtCalibrationTemperature.Text = "25")
+            Session.OnUi(Sub() s.Form.txtCalibrationTemperature.Text = "25")
             s.Click(s.Form.CalibrateBtn)
             ' 1.82 * 25 + 109 - sensor code 8Ah = 16.5, rounded to even.
             Assert.Equal(16, s.Board.Registers(&H15))

@@ -24,9 +24,9 @@ Public Class EepromTests
     Public Sub DevtoolsShowsTheWritersAndWriteStoresTheFormWithTodaysDate()
         Using s As New Session()
             Assert.False(s.Form.btnEEPROMWrite.Visible)
-            s.OnUi(Sub() s.Form.FWver.Text = "devtools")
+            Session.OnUi(Sub() s.Form.FWver.Text = "devtools")
             Assert.True(s.Form.WRProductIDBtn.Visible)
-            s.OnUi(Sub()
+            Session.OnUi(Sub()
                        s.Form.txtNumSerial.Text = "y1234"
                        s.Boxes("txtBoxArray")(4).Text = "0B"
                        s.Boxes("txtBoxVGNArray")(1).Text = "1000"

@@ -15,7 +15,7 @@ Public Class GammaTests
             Assert.Equal(Decimals(s.Board.Gamma(4)), s.Texts("RedGammaArray", 9))
             Assert.Equal(Decimals(s.Board.Gamma(1)), s.Texts("BlueGammaArray", 9))
             Assert.Equal("2.2", s.Form.txtSystemGamma.Text)
-            s.OnUi(Sub()
+            Session.OnUi(Sub()
                        s.Boxes("txtBoxGammaArray")(3).Text = "600"
                        s.Boxes("RedGammaArray")(4).Text = "700"
                        s.Boxes("BlueGammaArray")(5).Text = "800"
@@ -47,12 +47,12 @@ Public Class GammaTests
     Public Sub UpdateLutAndPresetsRebuildTheTablesFromTheSystemGamma()
         Using s As New Session()
             s.ShowTab(s.Form.TabPage2)
-            s.OnUi(Sub() s.Form.txtSystemGamma.Text = "1.8")
+            Session.OnUi(Sub() s.Form.txtSystemGamma.Text = "1.8")
             s.Click(s.Form.btnSetSystemGamma)
             Assert.Equal(180, s.Board.SystemGamma)
             Assert.Equal(CInt(1023 * 0.5 ^ (1 / 1.8)), s.Board.Gamma(2)(4))
             Assert.Equal(Decimals(s.Board.Gamma(4)), s.Texts("RedGammaArray", 9))
-            s.OnUi(Sub() s.Form.GammaCombo.SelectedIndex = 3)
+            Session.OnUi(Sub() s.Form.GammaCombo.SelectedIndex = 3)
             Assert.Equal(s.Board.Presets(3), s.Board.SystemGamma)
             Assert.Equal(CInt(1023 * 0.5 ^ (100 / s.Board.Presets(3))), s.Board.Gamma(1)(4))
         End Using
@@ -66,7 +66,7 @@ Public Class GammaTests
             Assert.Equal(Decimals(s.Board.Analog.Take(8)), s.Texts("txtBoxVGNArray", 8))
             s.Click(s.Form.btnFPGARead)
             Assert.Equal({"01", "00", "1E", "2D", "3C", "4B"}, s.Texts("txtBoxFPGAArray", 6))
-            s.OnUi(Sub() s.Boxes("txtBoxFPGAArray")(4).Text = "7E")
+            Session.OnUi(Sub() s.Boxes("txtBoxFPGAArray")(4).Text = "7E")
             s.Click(s.Form.btnFPGAWrite)
             Assert.Equal(&H7E, s.Board.Fpga(4))
         End Using

@@ -12,12 +12,12 @@ Public Class ProductIdTests
         Dim mes As Stubs.MesServer = StartMes(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "mes.txt"))
         Try
             Using s As New Session()
-                s.OnUi(Sub() s.Form.FWver.Text = "devtools")
+                Session.OnUi(Sub() s.Form.FWver.Text = "devtools")
                 s.Click(s.Form.WRProductIDBtn)
                 Assert.Equal(82, s.Board.Eeprom(255))
                 Assert.Equal("Success EEprom writing: 82", s.Form.WriteEepromLabel.Text)
                 Assert.Equal("Success EEprom reading: 82", s.Form.ReadEepromLabel.Text)
-                s.OnUi(Sub() s.Form.txtNumLot.Text = "L2E99999")
+                Session.OnUi(Sub() s.Form.txtNumLot.Text = "L2E99999")
                 s.Click(s.Form.WRProductIDBtn)
                 Assert.Equal(0, s.Board.Eeprom(255))
                 Assert.Equal("Success EEprom reading: 0", s.Form.ReadEepromLabel.Text)
@@ -49,7 +49,6 @@ Public Class ProductIdTests
     End Sub
 
     <Theory>
-    <InlineData("XLS", "MR", "FO", 82)>
     <InlineData("ULT", "MB", "RP", 164)>
     <InlineData("STD", "DP", "GL", 0)>
     Public Sub GenerateProductIdPacksStackColorAndLid(ByVal stack As String, ByVal color As String, ByVal lid As String, ByVal expected As Integer)

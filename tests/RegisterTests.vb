@@ -32,7 +32,7 @@ Public Class RegisterTests
             Assert.Equal("3C", shown(5))
             Assert.Equal("A7", shown(&H42))
             Assert.Equal(((&H8A + &H12) And &HFF).ToString("X2"), shown(&H17))
-            s.OnUi(Sub()
+            Session.OnUi(Sub()
                        s.Boxes("txtBoxArray")(7).Text = "5d"
                        s.Boxes("txtBoxArray")(&H40).Text = "C1"
                    End Sub)
@@ -50,8 +50,8 @@ Public Class RegisterTests
             Assert.Equal(&H42, s.Form.scrlBRT1.Value)
             Assert.Equal(CStr(&H58), s.Form.txtBRT2.Text)
             Dim stepRight As MethodInfo = GetType(ScrollBar).GetMethod("SmallIncrement", BindingFlags.NonPublic Or BindingFlags.Instance)
-            s.OnUi(Sub() stepRight.Invoke(s.Form.scrlBRT1, Nothing))
-            s.OnUi(Sub() stepRight.Invoke(s.Form.scrlBRT2, Nothing))
+            Session.OnUi(Sub() stepRight.Invoke(s.Form.scrlBRT1, Nothing))
+            Session.OnUi(Sub() stepRight.Invoke(s.Form.scrlBRT2, Nothing))
             Assert.Equal(&H43, s.Board.Registers(&H12))
             Assert.Equal(&H59, s.Board.Registers(&H13))
             Assert.Equal("43", s.Boxes("txtBoxArray")(&H12).Text)
@@ -65,14 +65,14 @@ Public Class RegisterTests
         File.Delete(defaults)
         Using s As New Session()
             Try
-                s.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "9A")
+                Session.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "9A")
                 s.Answer = DialogResult.No
                 s.Click(s.Form.btnWriteFile)
                 Assert.False(File.Exists(defaults))
                 s.Answer = DialogResult.Yes
                 s.Click(s.Form.btnWriteFile)
                 Assert.Equal(s.Texts("txtBoxArray", 67), File.ReadAllLines(defaults))
-                s.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "00")
+                Session.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "00")
                 s.Click(s.Form.btnOpenFile)
                 Assert.Equal("9A", s.Boxes("txtBoxArray")(9).Text)
             Finally
@@ -85,7 +85,7 @@ Public Class RegisterTests
     Public Sub LoadDefaultsWithoutTheFileFillsEveryRegister()
         File.Delete(Session.BesideExe("SXGA096.txt"))
         Using s As New Session()
-            s.OnUi(Sub() s.Boxes("txtBoxArray")(&H42).Text = "00")
+            Session.OnUi(Sub() s.Boxes("txtBoxArray")(&H42).Text = "00")
             s.Click(s.Form.btnOpenFile)
             Assert.Equal("64", s.Boxes("txtBoxArray")(&H42).Text)
             Assert.Equal("FF", s.Boxes("txtBoxArray")(&H3A).Text)
@@ -97,7 +97,7 @@ Public Class RegisterTests
     Public Sub ProductButtonResetsTheRegistersAndClosesThePort()
         File.Delete(Session.BesideExe("SXGA096.txt"))
         Using s As New Session()
-            s.OnUi(Sub() s.Boxes("txtBoxArray")(3).Text = "EE")
+            Session.OnUi(Sub() s.Boxes("txtBoxArray")(3).Text = "EE")
             s.Click(s.Form.btnProdSXGA096)
             Assert.Equal("06", s.Boxes("txtBoxArray")(3).Text)
             Assert.Equal(Color.LawnGreen, s.Form.btnProdSXGA096.BackColor)
