@@ -7,9 +7,10 @@ cd "$(dirname "$0")"
 dotnet build stubs/Stubs.vbproj -nologo -v q
 out=stubs/bin/Debug/net48
 . stubs/mono-env.sh
-mono "$out/Stubs.exe" board "${1:-/dev/ttyUSB0}" "$out/board.txt" & board=$!
+link=${1:-/dev/ttyUSB0}
+mono "$out/Stubs.exe" board "$link" "$out/board.txt" & board=$!
 mono "$out/Stubs.exe" mes 1433 "$out/mes.txt" & mes=$!
-trap 'kill $board $mes 2>/dev/null' EXIT
+trap 'kill $board $mes 2>/dev/null; rm -f "$link"' EXIT
 export MES_SERVER=127.0.0.1
 sleep 2
 mono "$out/Stubs.exe"
