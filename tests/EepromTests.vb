@@ -27,11 +27,11 @@ Public Class EepromTests
             Session.OnUi(Sub() s.Form.FWver.Text = "devtools")
             Assert.True(s.Form.WRProductIDBtn.Visible)
             Session.OnUi(Sub()
-                       s.Form.txtNumSerial.Text = "y1234"
-                       s.Boxes("txtBoxArray")(4).Text = "0B"
-                       s.Boxes("txtBoxVGNArray")(1).Text = "1000"
-                       s.Boxes("txtBoxGammaArray")(2).Text = "700"
-                   End Sub)
+                             s.Form.txtNumSerial.Text = "y1234"
+                             s.Boxes("txtBoxArray")(4).Text = "0B"
+                             s.Boxes("txtBoxVGNArray")(1).Text = "1000"
+                             s.Boxes("txtBoxGammaArray")(2).Text = "700"
+                         End Sub)
             s.Click(s.Form.btnEEPROMWrite)
             Assert.Equal("Y1234E318700412", Text.Encoding.ASCII.GetString(s.Board.Eeprom, 0, 15))
             Assert.Equal(&HB, s.Board.Eeprom(16 + 4))

@@ -16,10 +16,10 @@ Public Class GammaTests
             Assert.Equal(Decimals(s.Board.Gamma(1)), s.Texts("BlueGammaArray", 9))
             Assert.Equal("2.2", s.Form.txtSystemGamma.Text)
             Session.OnUi(Sub()
-                       s.Boxes("txtBoxGammaArray")(3).Text = "600"
-                       s.Boxes("RedGammaArray")(4).Text = "700"
-                       s.Boxes("BlueGammaArray")(5).Text = "800"
-                   End Sub)
+                             s.Boxes("txtBoxGammaArray")(3).Text = "600"
+                             s.Boxes("RedGammaArray")(4).Text = "700"
+                             s.Boxes("BlueGammaArray")(5).Text = "800"
+                         End Sub)
             s.Click(s.Form.btnGammaWrite)
             s.Click(s.Form.btnWriteRedGamma)
             s.Click(s.Form.btnWriteBlueGamma)

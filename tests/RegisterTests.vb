@@ -33,9 +33,9 @@ Public Class RegisterTests
             Assert.Equal("A7", shown(&H42))
             Assert.Equal(((&H8A + &H12) And &HFF).ToString("X2"), shown(&H17))
             Session.OnUi(Sub()
-                       s.Boxes("txtBoxArray")(7).Text = "5d"
-                       s.Boxes("txtBoxArray")(&H40).Text = "C1"
-                   End Sub)
+                             s.Boxes("txtBoxArray")(7).Text = "5d"
+                             s.Boxes("txtBoxArray")(&H40).Text = "C1"
+                         End Sub)
             s.Click(s.Form.btnWriteRegisters)
             Assert.Equal(&H5D, s.Board.Registers(7))
             Assert.Equal(&HC1, s.Board.Registers(&H40))
