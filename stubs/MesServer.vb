@@ -183,33 +183,14 @@ Public Class MesServer
         Console.WriteLine("MES alias " & aliasValue & " -> " & count & " row(s)")
     End Sub
 
-    ' TYPE_INFO and value of one RPC parameter; character types only (the others are refused).
+    ' TYPE_INFO and value of one RPC parameter; NVARCHAR only, as the program's @alias arrives.
     Private Function ReadParameterValue(ByVal d As Byte(), ByRef pos As Integer) As String
-        Dim type As Byte = d(pos)
-        Dim unicode As Boolean = (type = &HE7 OrElse type = &HEF)     ' NVARCHAR, NCHAR
-        If Not unicode AndAlso type <> &HA7 AndAlso type <> &HAF Then ' VARCHAR, CHAR
-            Throw New Exception("parameter type 0x" & Hex(type) & " is not supported")
-        End If
-        Dim maxLength As Integer = U16(d, pos + 1)
+        If d(pos) <> &HE7 Then Throw New Exception("parameter type 0x" & Hex(d(pos)) & " is not supported")
         pos += 1 + 2 + 5                                               ' type, max length, collation
-        Dim value As New IO.MemoryStream()
-        If maxLength = &HFFFF Then
-            ' (MAX) types are sent as PLP: total length (ULONGLONG), then chunks (DWORD length) up to a 0 chunk
-            Dim isNull As Boolean = (BitConverter.ToUInt64(d, pos) = ULong.MaxValue)
-            pos += 8
-            If isNull Then Return Nothing
-            Do
-                Dim chunk As Integer = BitConverter.ToInt32(d, pos) : pos += 4
-                If chunk = 0 Then Exit Do
-                value.Write(d, pos, chunk) : pos += chunk
-            Loop
-        Else
-            Dim length As Integer = U16(d, pos) : pos += 2
-            If length = &HFFFF Then Return Nothing
-            value.Write(d, pos, length) : pos += length
-        End If
-        If unicode Then Return Text.Encoding.Unicode.GetString(value.ToArray())
-        Return Text.Encoding.GetEncoding(1252).GetString(value.ToArray())
+        Dim length As Integer = U16(d, pos) : pos += 2
+        If length = &HFFFF Then Return Nothing
+        pos += length
+        Return Text.Encoding.Unicode.GetString(d, pos - length, length)
     End Function
 
     ' Length of the ALL_HEADERS block at the start of a batch or RPC request (0 if there is none).
