@@ -148,9 +148,9 @@ Partial Public Class frmMain
         txByte1(7) = &HA
         txByte1(8) = &HD
         ' Only elements 0 to 8 are sent; the array has ten elements.
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         ' Resetting the counter here makes the timeout count from this send, not from an earlier
         ' transfer.
         _100msCounter = 0
@@ -202,9 +202,9 @@ Partial Public Class frmMain
         txByte1(6) = &H53
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -246,9 +246,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -287,9 +287,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -330,9 +330,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -377,9 +377,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -428,9 +428,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -473,10 +473,10 @@ Partial Public Class frmMain
         txByte1(6) = &H49
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -519,9 +519,9 @@ Partial Public Class frmMain
         SerialPort1.Write(txByte1, 0, 1)
         Threading.Thread.Sleep(1)
         txByte1(0) = 114
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -562,10 +562,10 @@ Partial Public Class frmMain
         txByte1(6) = &H49
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -606,9 +606,9 @@ Partial Public Class frmMain
         SerialPort1.Write(txByte1, 0, 1)
         Threading.Thread.Sleep(1)
         txByte1(0) = 114
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -651,9 +651,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
 
         _100msCounter = 0
 
@@ -692,9 +692,9 @@ Partial Public Class frmMain
         txByte1(6) = &H53
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -733,9 +733,9 @@ Partial Public Class frmMain
         txByte1(6) = &H0
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -781,9 +781,9 @@ Partial Public Class frmMain
         txByte1(6) = tbl
         txByte1(7) = &HA
         txByte1(8) = &HD
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 9)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -908,11 +908,11 @@ Partial Public Class frmMain
         ExpectedByteCount = 4
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         txByte1(0) = &H53
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 1)
         System.Threading.Thread.Sleep(1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -944,10 +944,10 @@ Partial Public Class frmMain
         ExpectedByteCount = 3
 
         txByte1(0) = &H56
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")
@@ -988,9 +988,9 @@ Partial Public Class frmMain
         ExpectedByteCount = 29
         txByte1(0) = 82
 
+        RxString = ""
         SerialPort1.Write(txByte1, 0, 1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
 
         Do While Not RxString.Contains("0A 0D")

@@ -229,10 +229,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         ' Every command waits for RxString to contain "0A 0D", the hex text of the LF CR pair that
         ' ends each frame; only this first wait gives up, once _100msCounter passes 12, and the
@@ -260,10 +260,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -284,10 +284,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -307,10 +307,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -329,10 +329,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -353,10 +353,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -384,10 +384,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -403,10 +403,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -427,10 +427,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -446,10 +446,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
@@ -472,10 +472,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -492,10 +492,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -513,10 +513,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -532,10 +532,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -551,10 +551,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -571,10 +571,10 @@ Partial Public Class frmMain
         ByteArray(7) = 10
         ByteArray(8) = 13
 
+        RxString = ""
         SerialPort1.Write(ByteArray, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
@@ -591,10 +591,10 @@ Partial Public Class frmMain
             ByteArray(7) = 10
             ByteArray(8) = 13
 
+            RxString = ""
             SerialPort1.Write(ByteArray, 0, 9)
             System.Threading.Thread.Sleep(1)
             Application.DoEvents()
-            RxString = ""
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()

@@ -65,10 +65,10 @@ Partial Public Class frmMain
         ' Send <r>, which is the read command.
 
         bytestosend(0) = AscW("r")
+        RxString = ""
         SerialPort1.Write(bytestosend, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
 
         ' Wait for the server to respond.
 
@@ -127,10 +127,10 @@ Partial Public Class frmMain
         ' Send <N>, which is the GammaLUT read command.
 
         bytestosend(0) = AscW("N")
+        RxString = ""
         SerialPort1.Write(bytestosend, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
 
         ' Wait for the server to respond.
 
@@ -190,10 +190,10 @@ Partial Public Class frmMain
         ' Send <r>, which is the register read command.
 
         bytestosend(0) = AscW("r")
+        RxString = ""
         SerialPort1.Write(bytestosend, 0, 1)
 
         Application.DoEvents()
-        RxString = ""
 
         ' Wait for the server to respond.
 
@@ -294,11 +294,11 @@ Partial Public Class frmMain
         bytestosend(7) = 10                 ' <0A>
         bytestosend(8) = 13                 ' <0D>
 
+        RxString = ""
         SerialPort1.Write(bytestosend, 0, 9)
         Application.DoEvents()
 
         ' Wait for 2 seconds for the server to respond.
-        RxString = ""
         _100msCounter = 0
         Do While (Not RxString.Contains("0A 0D")) 'keep waiting until a return string is received or we timeout
             System.Windows.Forms.Application.DoEvents()
@@ -342,12 +342,12 @@ Partial Public Class frmMain
         bytestosend(7) = 10
         bytestosend(8) = 13
 
+        RxString = ""
         SerialPort1.Write(bytestosend, 0, 9)  'Send the write command out.
         Application.DoEvents()
 
         ' Wait for the server to respond.
 
-        RxString = ""
         _100msCounter = 0
         Do While (Not RxString.Contains("0A 0D")) 'keep waiting until a return string is received or we timeout
             System.Windows.Forms.Application.DoEvents()

@@ -621,12 +621,12 @@ Partial Public Class frmMain
         str(8) = &HD
 
 
+        RxString = "" 'clears string
         SerialPort1.Write(str, 0, 9)
 
         ' DoEvents lets the serial receive handler and the UI run while this call waits.
         Application.DoEvents()
 
-        RxString = "" 'clears string
 
         _100msCounter = 0
         ' The wait ends when RxString contains "0A 0D" or _100msCounter passes 2; the counter is
@@ -708,11 +708,11 @@ Partial Public Class frmMain
         str(8) = &HD
 
 
+        RxString = "" 'clears string
         SerialPort1.Write(str, 0, 9)
 
         Application.DoEvents()
 
-        RxString = "" 'clears string
 
         _100msCounter = 0
         Do While RxString.Contains("0A 0D") = False 'wait till CR & LF

@@ -688,10 +688,10 @@ L3:
         TxByteBuffer(6) = &H0
         TxByteBuffer(7) = &HA
         TxByteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(TxByteBuffer, 0, 9)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         Do
 
@@ -772,10 +772,10 @@ L3:
         TxByteBuffer(6) = &H0
         TxByteBuffer(7) = &HA
         TxByteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(TxByteBuffer, 0, 9)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         Do
 
@@ -906,10 +906,10 @@ L3:
         TxByteBuffer(6) = &H0
         TxByteBuffer(7) = &HA
         TxByteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(TxByteBuffer, 0, 9)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         Do
 
@@ -957,10 +957,10 @@ L3:
         TxByteBuffer(6) = &H0
         TxByteBuffer(7) = &HA
         TxByteBuffer(8) = &HD
+        RxString = ""
         SerialPort1.Write(TxByteBuffer, 0, 9)
         Application.DoEvents()
 
-        RxString = ""
         _100msCounter = 0
         Do
 
@@ -1020,9 +1020,9 @@ L3:
         cmdBuffer(7) = &HA
         cmdBuffer(8) = &HD
 
+        RxString = ""
         SerialPort1.Write(cmdBuffer, 0, 9)
 
-        RxString = ""
         _100msCounter = 0
         Do
 
@@ -1326,11 +1326,11 @@ L3:
             cmdBuffer(7) = &HA
             cmdBuffer(8) = &HD
 
+            RxString = ""
             SerialPort1.Write(cmdBuffer, 0, 9)
             System.Threading.Thread.Sleep(1)
             System.Windows.Forms.Application.DoEvents()
 
-            RxString = ""
             _100msCounter = 0
             Do
 

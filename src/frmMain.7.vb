@@ -355,10 +355,10 @@ Partial Public Class frmMain
         txdat(8) = &HD '// <CR>
 
         '//Send change EEPROM PAge size command
+        RxString = ""
         SerialPort1.Write(txdat, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
 
         Me._100msCounter = 0 '//Reset 100 millisecond counter
         Do
@@ -405,10 +405,10 @@ Partial Public Class frmMain
         txdat(6) = &H0 '// RESERVED
         txdat(7) = &HA '// <LF>
         txdat(8) = &HD '// <CR>
+        RxString = ""
         SerialPort1.Write(txdat, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         Me._100msCounter = 0 '//Reset 100 millisecond counter
         ' This wait has no timeout, so it returns only after a reply containing "0A 0D" arrives.
         Do
@@ -445,10 +445,10 @@ Partial Public Class frmMain
         txdat(8) = &HD '// <CR>
 
         '//Send change EEPROM PAge size command
+        RxString = ""
         SerialPort1.Write(txdat, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
 
         Me._100msCounter = 0 '//Reset 100 millisecond counter
         Do
@@ -492,10 +492,10 @@ Partial Public Class frmMain
         txdat(6) = &H0 '// RESERVED
         txdat(7) = &HA '// <LF>
         txdat(8) = &HD '// <CR>
+        RxString = ""
         SerialPort1.Write(txdat, 0, 9)
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
-        RxString = ""
         Me._100msCounter = 0 '//Reset 100 millisecond counter
         Do
             Application.DoEvents()

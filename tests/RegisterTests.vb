@@ -44,6 +44,20 @@ Public Class RegisterTests
     End Sub
 
     <Fact>
+    Public Sub WriteReachesEveryRegisterOfABoardThatAnswersAtOnce()
+        Using s As New Session()
+            s.Board.DelayMs = 0
+            Session.OnUi(Sub()
+                             For i = 0 To 66
+                                 s.Boxes("txtBoxArray")(i).Text = (i Xor &H5A).ToString("X2")
+                             Next
+                         End Sub)
+            s.Click(s.Form.btnWriteRegisters)
+            Assert.Equal(Enumerable.Range(0, 67).Select(Function(i) i Xor &H5A), s.Board.Registers.Take(67))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReadBrtAndTheSlidersFollowIdrfAndDimctl()
         Using s As New Session()
             s.Click(s.Form.btnReadBRT)

@@ -21,9 +21,7 @@ Public Class Session
     Public Sub New(Optional ByVal pickPort As Boolean = True)
         Dim state As String = Path.GetTempFileName()
         File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "board.txt"), state, True)
-        ' The program clears its reply text only after sending, so a reply that came sooner than that
-        ' would be lost; 50 ms leaves a loaded test machine room while every read still beats its timeout.
-        Board = New Stubs.Board(state) With {.DelayMs = 50}
+        Board = New Stubs.Board(state)
         Board.Start(Link)
         OnUi(Sub()
                  AddHandler Application.ThreadException, Sub(sender, e) failures.Add(e.Exception)
