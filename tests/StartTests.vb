@@ -11,6 +11,14 @@ Public Class StartTests
             Assert.Equal({"1", "498", "536", "556", "606", "660", "746", "847", "1023"}, s.Texts("txtBoxGammaArray", 9))
             Assert.Contains(Session.Link, s.Form.cmbPort.Items.Cast(Of String)())
             Assert.Equal({"Defaults file does not exist. Save to file for a custom set of default values.", "Please select a Comm Port."}, s.Messages)
+            s.ShowTab(s.Form.TabPage2)
+            Session.OnUi(Sub()
+                             s.Form.FWver.Text = "devtools"
+                             For Each control As Control In {s.Form.btnSetSystemGamma, s.Form.WRProductIDBtn, s.Form.WriteEepromLabel, s.Form.ReadEepromLabel}
+                                 Dim bounds As Rectangle = s.Form.RectangleToClient(control.Parent.RectangleToScreen(control.Bounds))
+                                 Assert.True(s.Form.ClientRectangle.Contains(bounds), control.Text & " lies outside the window")
+                             Next
+                         End Sub)
         End Using
     End Sub
 
