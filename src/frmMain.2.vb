@@ -39,7 +39,7 @@ Partial Public Class frmMain
         txtNumWafer.Text = ""
         txtNumSerial.Text = ""
         ' Address layout: 0-4 serial, 5-10 lot, 11-14 wafer, 15 reserved, 16-81 register defaults,
-        ' 83-84 FPGA, 85-116 VGN, 117-132 gamma, 137 month, 138 day, 139-140 year, 142-143 slope,
+        ' 83-84 FPGA, 85-116 VGN, 117-134 gamma, 137 month, 138 day, 139-140 year, 142-143 slope,
         ' 144-145 intercept; the other addresses in this range match no branch and are not read.
         For registerLoopVariable = 0 To 147
             ' Address 0 is read once more here and the result discarded, before the read on the
@@ -80,7 +80,7 @@ Partial Public Class frmMain
             End If
 
             If (registerLoopVariable > 82 And registerLoopVariable < 85) Then
-                RegisterString = Hex2Dec(ReadOLEDEEPROM(registerLoopVariable))
+                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
                 fromPC(registerLoopVariable) = RegisterString
                 ' Addresses 83 and 84 land in FPGA boxes 2 and 3.
                 txtBoxFPGAArray(registerLoopVariable - 81).Text = RegisterString
@@ -107,7 +107,7 @@ Partial Public Class frmMain
                 Msgs.Text &= registerLoopVariable & "  VGN: " & fromPC(registerLoopVariable) & ",  " & vbCr & vbLf
             End If
 
-            If (registerLoopVariable > 116 And registerLoopVariable < 133) Then
+            If (registerLoopVariable > 116 And registerLoopVariable < 135) Then
                 ' vgnArrayIndex is reused as a step counter, reset at 117 so that even counts
                 ' (117, 119, ...) read the high byte and odd counts the low byte.
                 If (registerLoopVariable = 117) Then vgnArrayIndex = 0
@@ -339,9 +339,9 @@ Partial Public Class frmMain
             Loop
         Next
 
-        'FPGA 82->85
-        CmdByte = 0
-        For registerLoopVariable = 82 To 85
+        'FPGA boxes 2-3 -> 83-84
+        CmdByte = 2
+        For registerLoopVariable = 83 To 84
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")

@@ -398,11 +398,8 @@ Partial Public Class frmMain
 
 
         Dim strRegisters As String = ""
-        strRegisters = txtSoftMesg.Text
 
         Dim i As Integer = 0
-        ' The loader takes the first 67 lines as registers, so any text in txtSoftMesg is written
-        ' ahead of them and shifts every register down by its line count.
         For i = 0 To 66
             strRegisters = strRegisters & txtBoxArray(i).Text & vbCrLf
             Thread.Sleep(1)
@@ -552,9 +549,9 @@ Partial Public Class frmMain
             Next
             Thread.Sleep(20)
 
-            ' This sends gamma boxes 0 to 7, so box 0 goes out with whatever it already shows and
-            ' box 8 is displayed but not sent; CInt throws if a box holds non-numeric text.
-            For I As Integer = 0 To 7
+            ' This sends gamma boxes 0 to 8, so box 0 goes out with whatever it already shows; CInt
+            ' throws if a box holds non-numeric text.
+            For I As Integer = 0 To 8
                 If color = 1 Then
                     GC = CInt(BlueGammaArray(I).Text)
                     Rd_HByte = CByte(GC \ 256)

@@ -495,7 +495,7 @@ Partial Public Class frmMain
 
                 'get the address. This is the position to write to
                 'and put in a Long even though only the low 16 bits are used
-                address = Val("&h" & LSet(Text, 4))
+                address = Val("&h" & LSet(Text, 4) & "&")
                 Text = Mid(Text, 5)
 
                 'what type of line is this

@@ -3,7 +3,7 @@ Public Class BootAndTemperatureTests
     <Fact>
     Public Sub ProgramWritesTheHexFileRowsThroughTheBootloader()
         Dim hex As String = Path.GetTempFileName() & ".hex"
-        File.WriteAllLines(hex, {":10010000000102030405060708090A0B0C0D0E0F68", ":10014000F0F1F2F3F4F5F6F7F8F9FAFBFCFDFEFF38", ":00000001FF"})
+        File.WriteAllLines(hex, {":10010000000102030405060708090A0B0C0D0E0F68", ":10014000F0F1F2F3F4F5F6F7F8F9FAFBFCFDFEFF38", ":04800000A1A2A3A4F2", ":00000001FF"})
         Using s As New Session()
             s.ShowTab(s.Form.TabPage3)
             s.FileToOpen = hex
@@ -11,6 +11,7 @@ Public Class BootAndTemperatureTests
             Assert.Equal(Enumerable.Range(0, 16), s.Board.Flash.Skip(&H100).Take(16).Select(Function(b) CInt(b)))
             Assert.Equal(&HFF, s.Board.Flash(&H110))
             Assert.Equal(Enumerable.Range(&HF0, 16), s.Board.Flash.Skip(&H140).Take(16).Select(Function(b) CInt(b)))
+            Assert.Equal({&HA1, &HA2, &HA3, &HA4, &HFF}, s.Board.Flash.Skip(&H8000).Take(5).Select(Function(b) CInt(b)))
             Assert.EndsWith("Write OK Finished." & vbCrLf, s.Form.Msgs.Text)
         End Using
     End Sub

@@ -39,7 +39,7 @@ Public Class GammaTests
             s.Click(s.Form.ReadGreenLUT)
             Assert.Equal(Enumerable.Range(0, 256).Select(Function(i) 1020 - i * 4), s.Board.Lut(2))
             Assert.Equal({"1", "1016", "1008", "992", "960", "896", "768", "512", "0"}, s.Texts("txtBoxGammaArray", 9))
-            Assert.Equal({1, 1016, 1008, 992, 960, 896, 768, 512}, s.Board.Gamma(2).Take(8))
+            Assert.Equal({1, 1016, 1008, 992, 960, 896, 768, 512, 0}, s.Board.Gamma(2))
         End Using
     End Sub
 

@@ -79,7 +79,10 @@ Public Class RegisterTests
         File.Delete(defaults)
         Using s As New Session()
             Try
-                Session.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "9A")
+                Session.OnUi(Sub()
+                                 s.Boxes("txtBoxArray")(9).Text = "9A"
+                                 s.Form.txtSoftMesg.Text = "Temperature Sensor Calibration Complete."
+                             End Sub)
                 s.Answer = DialogResult.No
                 s.Click(s.Form.btnWriteFile)
                 Assert.False(File.Exists(defaults))
@@ -89,6 +92,7 @@ Public Class RegisterTests
                 Session.OnUi(Sub() s.Boxes("txtBoxArray")(9).Text = "00")
                 s.Click(s.Form.btnOpenFile)
                 Assert.Equal("9A", s.Boxes("txtBoxArray")(9).Text)
+                Assert.Equal("00", s.Boxes("txtBoxArray")(0).Text)
             Finally
                 File.Delete(defaults)
             End Try
