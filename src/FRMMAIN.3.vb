@@ -255,6 +255,9 @@ Partial Public Class frmMain
             Application.DoEvents()  'Force the system to "do the events". This means that the latest event will be executed at this point. In this 
             'case this event is triggered by the timer. So the switch condition should be updated while the loop is still running because 
             'you are giving the opportunity to the Property Get to report the latest updated value.
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
@@ -296,6 +299,9 @@ Partial Public Class frmMain
             Application.DoEvents()  'Force the system to "do the events". This means that the latest event will be executed at this point. In this 
             'case this event is triggered by the timer. So the switch condition should be updated while the loop is still running because 
             'you are giving the opportunity to the Property Get to report the latest updated value.
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         Loop
         Dim MSB(1) As Char
         Dim LSB(1) As Char
@@ -411,12 +417,16 @@ Partial Public Class frmMain
         ExpectedByteCount = 7
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         dataVal = Val(txtSystemGamma.Text) * 100
-        ' Capping at 250 keeps the value inside the Byte it is written to; anything over 255 would
-        ' overflow on assignment. The box and message are updated so the user sees the value
-        ' actually sent.
+        ' Clamping to 10-250 keeps the value inside the Byte it is written to; anything over 255
+        ' or below 0 would overflow on assignment. The box and message are updated so the user sees
+        ' the value actually sent.
         If dataVal > 250 Then
             dataVal = 250
             txtSystemGamma.Text = "2.5"
+            txtSoftMesg.Text = "System Gamma between (0.1 - 2.5)"
+        ElseIf dataVal < 10 Then
+            dataVal = 10
+            txtSystemGamma.Text = "0.1"
             txtSoftMesg.Text = "System Gamma between (0.1 - 2.5)"
         End If
         txByte1(0) = &H43
@@ -548,7 +558,7 @@ Partial Public Class frmMain
         Dim txByte1(9) As Byte
         Dim hexStr As String
 
-        If SerialTransmissionFlag = True Then Return ""
+        If SerialTransmissionFlag = True Then Return 0
         SerialTransmissionFlag = True
         ExpectedByteCount = 7
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
@@ -592,8 +602,8 @@ Partial Public Class frmMain
         Dim txByte1(1) As Byte
         Dim hexStr As String
 
-        If SerialTransmissionFlag = True Then Return ""
-        If RegAddr > &HFF Or RegAddr < 0 Then Return ""
+        If SerialTransmissionFlag = True Then Return 0
+        If RegAddr > &HFF Or RegAddr < 0 Then Return 0
         SerialTransmissionFlag = True
         ExpectedByteCount = 3
         txByte1(0) = 101
@@ -663,6 +673,9 @@ Partial Public Class frmMain
             'case this event is triggered by the timer. So the switch condition should be updated while the loop is still running because 
             'you are giving the opportunity to the Property Get to report the latest updated value.
             System.Threading.Thread.Sleep(10)
+            If _100msCounter > 2 Then
+                Return CheckSerialResponseTime()
+            End If
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(9, 2)

@@ -175,7 +175,7 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub checkValidSerialInfo()
 
-        If (txtNumLot.Text.Length <> 6) Then MessageBox.Show("Lot # is incorrect, return unit to displaycheck station")
+        If (txtNumLot.Text.Length <> 8) Then MessageBox.Show("Lot # is incorrect, return unit to displaycheck station")
 
         If (txtNumWafer.Text.Length <> 4) Then MessageBox.Show("Wafer # is incorrect, return unit to displaycheck station")
 
@@ -235,12 +235,11 @@ Partial Public Class frmMain
         Application.DoEvents()
         _100msCounter = 0
         ' Every command waits for RxString to contain "0A 0D", the hex text of the LF CR pair that
-        ' ends each frame; only this first wait gives up, once _100msCounter passes 12, and the
-        ' later waits check no counter.
+        ' ends each frame, and gives up once _100msCounter passes 12.
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
             ' Returning here skips every write and the save, so the module is left unchanged when
-            ' the LED-mode command gets no reply.
+            ' the LED-mode command gets no reply; a later unanswered command stops the write there.
             If (_100msCounter > 12) Then Return
         Loop
         System.Threading.Thread.Sleep(100)
@@ -267,6 +266,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
         Next
         'UDP. Lot Information
@@ -291,6 +291,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
         Next
         'UDP. Wafer Information
@@ -314,6 +315,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
         Next
         'UDP 16->81
@@ -336,6 +338,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
         Next
 
@@ -360,6 +363,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
 
             CmdByte += 1
@@ -391,6 +395,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
 
             ByteArray(0) = Asc("C")
@@ -410,6 +415,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
             CmdByte += 1
         Next
@@ -434,6 +440,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
 
             ByteArray(0) = AscW("C")
@@ -453,6 +460,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
             CmdByte += 1
         Next
@@ -479,6 +487,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
 
         'Day
@@ -499,6 +508,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
         'Year
         ByteArray(0) = AscW("C")
@@ -520,6 +530,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
         'Year
         ByteArray(0) = AscW("C")
@@ -539,6 +550,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
         'Color
         ByteArray(0) = AscW("C")
@@ -558,6 +570,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
 
         'Stack
@@ -578,6 +591,7 @@ Partial Public Class frmMain
         _100msCounter = 0
         Do While Not RxString.Contains("0A 0D")
             Application.DoEvents()
+            If (_100msCounter > 12) Then Return
         Loop
         'Save EEPROM
         For registerLoopVariable = 0 To 1
@@ -598,6 +612,7 @@ Partial Public Class frmMain
             _100msCounter = 0
             Do While Not RxString.Contains("0A 0D")
                 Application.DoEvents()
+                If (_100msCounter > 12) Then Return
             Loop
         Next
     End Sub

@@ -326,7 +326,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub radioSerialModeSPI_CheckedChanged(sender As Object, e As EventArgs)
-        DeviceSerialMode = "I"
+        DeviceSerialMode = "S"
     End Sub
 
     Private Sub CreateDefaultsFolder()
@@ -826,7 +826,7 @@ Partial Public Class frmMain
                                 Data_Byte = CByte((i - (Add_MByte * 256)))
                                 Add_LByte = Data_Byte
                             Else
-                                Add_MByte = CByte(i)
+                                Add_LByte = CByte(i)
                             End If
                         End If
 

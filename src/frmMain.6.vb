@@ -35,6 +35,9 @@ Partial Public Class frmMain
         MEM_START = &H0
         MEM_END = &H10000
 
+        If Not SerialPort1.IsOpen Then
+            SerialPort1.Open()
+        End If
         SerialPort1.DiscardInBuffer()
 
         SectionAddress = 0
@@ -158,8 +161,10 @@ Partial Public Class frmMain
 
 
                 ' ReturnMessage starts as Nothing, and in VB Nothing = "" is True, so the loop is
-                ' always entered. Its only exit is the first non-empty ReadExisting. Any text ends
-                ' the wait, but only a reply starting with "K" or "N" is reported.
+                ' always entered. It ends on the first non-empty ReadExisting, or after 20 ticks
+                ' without one, which stops the load as failed. Any text ends the wait, but only a
+                ' reply starting with "K" or "N" is reported.
+                _100msCounter = 0
                 Do While ReturnMessage = ""
                     Application.DoEvents()
 
@@ -171,6 +176,10 @@ Partial Public Class frmMain
                         Msgs.Text = Msgs.Text & "Write Failed" & vbCrLf
                     End If
                     Application.DoEvents()
+                    If _100msCounter > 20 Then
+                        Msgs.Text = Msgs.Text & "Write Failed" & vbCrLf
+                        Exit Sub
+                    End If
 
                 Loop
 
@@ -202,7 +211,7 @@ Partial Public Class frmMain
         SectionCount = 0
 
         'write
-        For i = MEM_START To MEM_END - 64 Step 64
+        For i = MEM_START To MEM_END - 63 Step 64
 
             'make sure the section is being marked as used by MPLAB
             'The section aligns on 4K boundries so no additional alignment to a 128 word address is needed
@@ -239,8 +248,8 @@ Partial Public Class frmMain
                     byteLow = 0
                     If i > &HFF& Then
                         ' Splits the address into its two bytes. For example, &H1A40 gives
-                        ' byteHigh &H1A and byteLow &H40. The last row starts at &HFFBF - 63 =
-                        ' &HFF80, so byteHigh never exceeds &HFF.
+                        ' byteHigh &H1A and byteLow &H40. The last row starts at &HFFFF - 63 =
+                        ' &HFFC0, so byteHigh never exceeds &HFF.
                         byteHigh = i \ &H100
                         ByteLowAboveFF = i - byteHigh * &H100
                         byteLow = ByteLowAboveFF
@@ -276,8 +285,9 @@ Partial Public Class frmMain
 
 
                     ' ReturnMessage is reset to Nothing above, which compares equal to "" and
-                    ' forces at least one read. The only way out is a non-empty reply, so a silent
-                    ' target keeps this loop spinning with the UI still live through DoEvents.
+                    ' forces at least one read. The loop ends on a non-empty reply, or after 20
+                    ' ticks of a silent target, which stops the programming as failed.
+                    _100msCounter = 0
                     Do While ReturnMessage = ""
                         Application.DoEvents()
 
@@ -289,6 +299,10 @@ Partial Public Class frmMain
                             Msgs.Text = Msgs.Text & "Write Failed" & vbCrLf
                         End If
                         Application.DoEvents()
+                        If _100msCounter > 20 Then
+                            Msgs.Text = Msgs.Text & "Write Failed" & vbCrLf
+                            Exit Sub
+                        End If
 
                     Loop
 
@@ -334,7 +348,7 @@ Partial Public Class frmMain
             ProgramFileTextBox.Text = OpenFileDialog1.FileName
             ' The file is loaded into mem before the port is touched, so a bad file stops here
             ' without sending anything to the target.
-            LoadHexFile((OpenFileDialog1.FileName))
+            If Not LoadHexFile((OpenFileDialog1.FileName)) Then Exit Sub
         End With
 
         ' btnConnect closes and reopens the port itself, so this Open only keeps the port usable
@@ -437,7 +451,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Public Sub LoadHexFile(ByVal name As String)
+    Public Function LoadHexFile(ByVal name As String) As Boolean
         Dim FileNum As Long
         Dim Text As String
         Dim Data As String
@@ -449,15 +463,15 @@ Partial Public Class frmMain
         PrevAddr = 0
 
         'initialize the memory & set all bytes to empty
-        For i = 0 To &HFFFF
+        For i = 0 To &H10000
             ' Every address not named in the file reads as &HFF, the erased value. writeProgram
             ' skips any row that holds only &HFF, so this fill decides which rows get sent. mem
-            ' must have indices through &HFFFF.
+            ' must have indices through &H10000, the 65th byte of the top row.
             mem(i) = &HFF
         Next i
 
-        ' L1 reports open failures and L3 reports errors while reading lines, and both leave mem
-        ' partly filled. The normal exit closes the file.
+        ' L1 reports open failures and L3 reports errors while reading lines; both leave mem
+        ' partly filled and return False. The normal exit and L3 close the file.
         On Error GoTo L1
 
         'open file
@@ -472,11 +486,13 @@ Partial Public Class frmMain
 
             'and read a line of text
             Text = LineInput(FileNum)
-            If InStr(Text, ":020", CompareMethod.Text) > 0 Then
+            ' An extended address record for a segment past the first 64 KB (config bits, EEPROM
+            ' data) ends the read; segment 0000 goes on to Case 4 below.
+            If InStr(Text, ":02000004", CompareMethod.Text) > 0 And Mid(Text, 10, 4) <> "0000" Then
 
                 Text = Text
 
-                Exit Sub
+                Exit While
 
 
                 'if begins with : then Hex Data line ":100000000333034A15669635802F"
@@ -542,15 +558,17 @@ Partial Public Class frmMain
         'close the file
         FileClose(FileNum)
 
-        Exit Sub
+        LoadHexFile = True
+        Exit Function
 
 L1:                                'file open errors go here...
         MsgBox("Error opening '" & name & "' for input")
-        Exit Sub
+        Exit Function
 L3:
         MsgBox("Error loading hex file")
+        FileClose(FileNum)
 
-    End Sub
+    End Function
 
     Private Sub CalibrateBtn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalibrateBtn.Click
 
@@ -558,6 +576,10 @@ L3:
         'after waiting a sec to allow the temp related a2d value
         'to settle. Calculates offset value to write to register 21.
 
+        If Not IsNumeric(txtCalibrationTemperature.Text) Then
+            MessageBox.Show("Enter the calibration temperature in degrees C.")
+            Exit Sub
+        End If
         DisableBtns()
         Dim OffsetValue As Double
         Dim InitialTempReading As Integer
@@ -695,12 +717,17 @@ L3:
         _100msCounter = 0
         Do
 
-            ' RxString is cleared above and is never filled in this method. The only exit is when
-            ' other code, run through DoEvents, appends the "0A 0D" terminator.
+            ' RxString is cleared above and is never filled in this method. The loop ends when
+            ' other code, run through DoEvents, appends the "0A 0D" terminator, or after three
+            ' ticks without it, leaving the box as it was.
             If (RxString.Contains("0A 0D")) Then
                 Exit Do
             End If
             System.Windows.Forms.Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
 
         Loop
 
@@ -783,6 +810,10 @@ L3:
                 Exit Do
             End If
             System.Windows.Forms.Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
 
         Loop
 
@@ -917,6 +948,10 @@ L3:
                 Exit Do
             End If
             System.Windows.Forms.Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
 
         Loop
 
@@ -968,6 +1003,10 @@ L3:
                 Exit Do
             End If
             System.Windows.Forms.Application.DoEvents()
+            If _100msCounter > 2 Then
+                SerialTransmissionFlag = False
+                Exit Sub
+            End If
 
         Loop
 
@@ -1338,6 +1377,7 @@ L3:
                     Exit Do
                 End If
                 System.Windows.Forms.Application.DoEvents()
+                If _100msCounter > 2 Then Exit Sub
 
             Loop
 

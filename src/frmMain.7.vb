@@ -7,20 +7,31 @@ Partial Public Class frmMain
     Private components As System.ComponentModel.IContainer
 
     Private Sub WRProductIDBtn_Click(sender As Object, e As EventArgs) Handles WRProductIDBtn.Click
-        Call getMESProductInfo(txtNumLot.Text, txtNumWafer.Text, mes_Stack, mes_Lid, mes_Color)
+        ' A lot and wafer that MES cannot resolve to stack, lid and color write nothing.
+        If getMESProductInfo(txtNumLot.Text, txtNumWafer.Text, mes_Stack, mes_Lid, mes_Color) <> 0 Then
+            Me.WriteEepromLabel.Text = "Fail EEprom writing: MES"
+            Me.WriteEepromLabel.ForeColor = Color.Red
+            Exit Sub
+        End If
         Call GenerateProductID(mes_Lid, mes_Color)
         CurrentDisplayEepromSize = DetermineEEPROMSize()
 
-
+        Dim written As String
         ' Size "64" selects the two-byte-address commands. Any other reply, including the 0
         ' returned on timeout, uses the one-byte-address commands.
         If CurrentDisplayEepromSize = "64" Then
-            Call WriteEELarge(255, EEpromFullProductID)
+            written = WriteEELarge(255, EEpromFullProductID)
         Else
-            Call WriteEESmall(255, EEpromFullProductID)
+            written = WriteEESmall(255, EEpromFullProductID)
         End If
-        Me.WriteEepromLabel.Text = "Success EEprom writing: " & EEpromFullProductID.ToString()
-        Me.WriteEepromLabel.ForeColor = Color.Green
+        ' The writers return 0 when a step timed out.
+        If written = "0" Then
+            Me.WriteEepromLabel.Text = "Fail EEprom writing: " & EEpromFullProductID.ToString()
+            Me.WriteEepromLabel.ForeColor = Color.Red
+        Else
+            Me.WriteEepromLabel.Text = "Success EEprom writing: " & EEpromFullProductID.ToString()
+            Me.WriteEepromLabel.ForeColor = Color.Green
+        End If
 
         Dim tempbyte As Byte
         If CurrentDisplayEepromSize = "64" Then
@@ -410,11 +421,13 @@ Partial Public Class frmMain
         System.Threading.Thread.Sleep(1)
         Application.DoEvents()
         Me._100msCounter = 0 '//Reset 100 millisecond counter
-        ' This wait has no timeout, so it returns only after a reply containing "0A 0D" arrives.
         Do
             Application.DoEvents()
+            If (Me._100msCounter > 12) Then
+                Return 0
+            End If
         Loop Until RxString.Contains("0A 0D") '//Wait to receive <CR><LF> 0A 0D
-        ' Returns the address on success and 0 if any earlier step timed out, both as String.
+        ' Returns the address on success and 0 if any step timed out, both as String.
         Return eeloc
     End Function
     Function WriteEELarge(ByVal eeloc As Integer, ByVal eeval As Integer) As String
@@ -499,6 +512,9 @@ Partial Public Class frmMain
         Me._100msCounter = 0 '//Reset 100 millisecond counter
         Do
             Application.DoEvents()
+            If (Me._100msCounter > 12) Then
+                Return 0
+            End If
         Loop Until RxString.Contains("0A 0D") '//Wait to receive <CR><LF> 0A 0D
         Return eeloc
     End Function

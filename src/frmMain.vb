@@ -282,7 +282,7 @@ Partial Public Class frmMain
             txtBoxChangeBackColor(45)
 
             SerialHexMSB = Hex2Dec(ReadRegister(46))
-            txtBoxChangeBackColor(45)
+            txtBoxChangeBackColor(46)
 
             ' MSB and LSB form one 16-bit value; for example, MSB 0x01 and LSB 0x2C give 300.
             SerialIntArray(I) = Val(SerialHexMSB) * 256 + Val(SerialHexLSB)

@@ -24,15 +24,15 @@ Module modDefaultRegisters
     Public DefaultLUT(9) As String
 
     ''' <summary>
-    ''' Clears the names and the values together, over indices 0 to 65. It runs at the start of
+    ''' Clears the names and the values together, over indices 0 to 66. It runs at the start of
     ''' SetDefaultRegistersNames, so loading names also wipes any values already loaded in that
-    ''' range. Entries above 65 keep whatever was last written to them.
+    ''' range. Entries above 66 keep whatever was last written to them.
     ''' </summary>
     Public Sub ClearDefaultsRegs()
         Dim I As Integer
 
         'Just clean up the register array with values out of range
-        For I = 0 To 65
+        For I = 0 To 66
             ' "NA" marks a value as not set for the chosen product. Consumers must treat it as "no
             ' register here", not parse it as hex.
             DefaultRegs(I) = "NA"
@@ -41,8 +41,8 @@ Module modDefaultRegisters
     End Sub
 
     ''' <summary>
-    ''' Clears only the values and leaves the names alone. It reaches index 66, one more than
-    ''' ClearDefaultsRegs, so SXGA096's last value is reset as well.
+    ''' Clears only the values and leaves the names alone. Like ClearDefaultsRegs it reaches index
+    ''' 66, so SXGA096's last value is reset as well.
     ''' </summary>
     Public Sub ClearDefaultRegValues()
         Dim I As Integer
@@ -604,14 +604,14 @@ Module modDefaultRegisters
 
     ''' <summary>
     ''' Loads the register names for one product into DefaultRegNames. Because it starts with
-    ''' ClearDefaultsRegs, it also resets DefaultRegs 0 to 65 to "NA". Call it before
+    ''' ClearDefaultsRegs, it also resets DefaultRegs 0 to 66 to "NA". Call it before
     ''' SetDefaultRegisterValues, or the values just loaded are lost.
     ''' </summary>
     Public Sub SetDefaultRegistersNames(ByVal DUT As String)
-        ' Wipes both arrays over indices 0 to 65. Index 66 of either array is not cleared here.
+        ' Wipes both arrays over indices 0 to 66.
         ClearDefaultsRegs()
         ' DUT must match a Case label exactly. Any other text, including "COMPOSITE", leaves names
-        ' 0 to 65 empty.
+        ' 0 to 66 empty.
         Select Case DUT
             Case "REV2"
                 DefaultRegNames(0) = "STATUS"
@@ -886,8 +886,8 @@ Module modDefaultRegisters
                 DefaultRegNames(59) = "IDRF_B"
                 DefaultRegNames(60) = "DIMCTL_B"
 
-            ' Names run to index 66, matching the SXGA096 value range. ClearDefaultsRegs stops at
-            ' 65, so this name is only ever replaced, never cleared.
+            ' Names run to index 66, matching the SXGA096 value range and the last index
+            ' ClearDefaultsRegs clears.
             Case "SXGA096"
                 DefaultRegNames(0) = "STATUS"
                 DefaultRegNames(1) = "VINMODE"

@@ -18,6 +18,8 @@ Public Class Board
     Public Flash(65536 + 64) As Byte
     ''' <summary>Milliseconds between a whole frame and its reply, as a board at 9600 baud would take.</summary>
     Public DelayMs As Integer = 30
+    ''' <summary>Frames the board drops unanswered, as when unplugged, by their c1 c2 (e.g. "q1").</summary>
+    Public Unanswered As New List(Of String)
 
     Private ReadOnly statePath As String
     Private master, slave As Integer
@@ -129,6 +131,10 @@ Public Class Board
         If received.Count < whole Then Exit Sub
         Dim bytes() As Byte = received.ToArray()
         received.Clear()
+        If Not bootloader AndAlso Unanswered.Contains(Chr(bytes(1)) & Chr(bytes(2))) Then
+            Console.WriteLine(HexText(bytes) & " -> (dropped)")
+            Exit Sub
+        End If
         Try
             If bootloader Then StoreRow(bytes) Else Answer(bytes)
         Catch ex As Exception

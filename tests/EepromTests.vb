@@ -54,4 +54,16 @@ Public Class EepromTests
         End Using
     End Sub
 
+    <Fact>
+    Public Sub WriteStopsWhereTheBoardStopsAnswering()
+        Using s As New Session()
+            Session.OnUi(Sub() s.Form.FWver.Text = "devtools")
+            s.Board.Unanswered.Add("w1")
+            Dim before As Byte() = s.Board.Eeprom.ToArray()
+            s.Click(s.Form.btnEEPROMWrite)
+            Assert.Equal(before, s.Board.Eeprom)
+            Assert.True(s.Form.btnEEPROMWrite.Enabled)
+        End Using
+    End Sub
+
 End Class

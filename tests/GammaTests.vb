@@ -47,6 +47,10 @@ Public Class GammaTests
     Public Sub UpdateLutAndPresetsRebuildTheTablesFromTheSystemGamma()
         Using s As New Session()
             s.ShowTab(s.Form.TabPage2)
+            Session.OnUi(Sub() s.Form.txtSystemGamma.Text = "-1")
+            s.Click(s.Form.btnSetSystemGamma)
+            Assert.Equal(10, s.Board.SystemGamma)
+            Assert.Equal("0.1", s.Form.txtSystemGamma.Text)
             Session.OnUi(Sub() s.Form.txtSystemGamma.Text = "1.8")
             s.Click(s.Form.btnSetSystemGamma)
             Assert.Equal(180, s.Board.SystemGamma)
@@ -69,6 +73,22 @@ Public Class GammaTests
             Session.OnUi(Sub() s.Boxes("txtBoxFPGAArray")(4).Text = "7E")
             s.Click(s.Form.btnFPGAWrite)
             Assert.Equal(&H7E, s.Board.Fpga(4))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub UnansweredVgnFpgaAndPresetReadsLeaveTheTabUsable()
+        Using s As New Session()
+            s.ShowTab(s.Form.TabPage2)
+            s.Board.Unanswered.AddRange({"AO", "GF", "g" & ChrW(3)})
+            s.Click(s.Form.btnVGNRead)
+            Assert.All(s.Texts("txtBoxVGNArray", 8), Sub(text) Assert.Equal("0", text))
+            s.Click(s.Form.btnFPGARead)
+            Assert.Equal({"FF", "FF", "FF", "FF", "FF", "FF"}, s.Texts("txtBoxFPGAArray", 6))
+            Session.OnUi(Sub() s.Form.GammaCombo.SelectedIndex = 3)
+            Assert.Equal(&HDC, s.Board.SystemGamma)
+            s.Click(s.Form.btnGammaRead)
+            Assert.Equal(Decimals(s.Board.Gamma(2)), s.Texts("txtBoxGammaArray", 9))
         End Using
     End Sub
 

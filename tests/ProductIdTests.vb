@@ -17,10 +17,17 @@ Public Class ProductIdTests
                 Assert.Equal(82, s.Board.Eeprom(255))
                 Assert.Equal("Success EEprom writing: 82", s.Form.WriteEepromLabel.Text)
                 Assert.Equal("Success EEprom reading: 82", s.Form.ReadEepromLabel.Text)
-                Session.OnUi(Sub() s.Form.txtNumLot.Text = "L2E99999")
+                s.Board.Unanswered.Add("q1")
                 s.Click(s.Form.WRProductIDBtn)
-                Assert.Equal(0, s.Board.Eeprom(255))
-                Assert.Equal("Success EEprom reading: 0", s.Form.ReadEepromLabel.Text)
+                Assert.Equal("Fail EEprom writing: 82", s.Form.WriteEepromLabel.Text)
+                s.Board.Unanswered.Add("P1")
+                s.Click(s.Form.WRProductIDBtn)
+                Assert.Equal("Fail EEprom writing: 82", s.Form.WriteEepromLabel.Text)
+                Session.OnUi(Sub() s.Form.txtNumLot.Text = "L2E99999")
+                s.Board.Eeprom(255) = 7
+                s.Click(s.Form.WRProductIDBtn)
+                Assert.Equal(7, s.Board.Eeprom(255))
+                Assert.Equal("Fail EEprom writing: MES", s.Form.WriteEepromLabel.Text)
             End Using
         Finally
             mes.Stop()

@@ -23,6 +23,23 @@ Public Class RegisterTests
     End Sub
 
     <Fact>
+    Public Sub UnansweredVersionAndCorrectionFactorsDoNotHoldUpThePortPick()
+        Dim factors As String = Session.BesideExe("CorrectionFactor.txt")
+        Using s As New Session(pickPort:=False)
+            File.WriteAllText(factors, String.Join(vbCrLf, Enumerable.Range(1, 18).Select(Function(i) i.ToString("X2"))))
+            s.Board.Unanswered.AddRange({"a0", "EO"})
+            Try
+                s.PickPort()
+            Finally
+                File.Delete(factors)
+            End Try
+            Assert.Equal("X0057", s.Form.txtNumSerial.Text)
+            Assert.Equal("", s.Form.FWver.Text)
+            Assert.True(s.Form.btnReadRegisters.Enabled)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ReadShowsTheBoardsRegistersAndWriteSendsTheBoxes()
         Using s As New Session()
             s.Board.Registers(5) = &H3C
@@ -130,6 +147,8 @@ Public Class RegisterTests
             s.Click(s.Form.btnReadRegisters)
             Assert.Equal({"FF", "FF", "FF"}, s.Texts("txtBoxArray", 3))
             Assert.Equal("Serial communication or device Issue, Confirm a good device is plugged in, then Check cables", s.Messages.Last())
+            s.Click(s.Form.btnWriteRegisters)
+            Assert.True(s.Form.btnWriteRegisters.Enabled)
         End Using
     End Sub
 
