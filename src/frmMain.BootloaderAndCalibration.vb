@@ -351,12 +351,12 @@ Partial Public Class frmMain
             If Not LoadHexFile((OpenFileDialog1.FileName)) Then Exit Sub
         End With
 
-        ' btnConnect closes and reopens the port itself, so this Open only keeps the port usable
-        ' until then.
+        ' ConnectToBootloader closes and reopens the port itself, so this Open only keeps the port
+        ' usable until then.
         If Not SerialPort1.IsOpen Then
             SerialPort1.Open()
         End If
-        Connected = btnConnect()
+        Connected = ConnectToBootloader()
         Application.DoEvents()
 
         If Connected = False Then
@@ -370,7 +370,7 @@ Partial Public Class frmMain
         End If
     End Sub
 
-    Private Function btnConnect() As Boolean
+    Private Function ConnectToBootloader() As Boolean
         Dim i As Integer
         Dim idx As Integer
         Dim Connected As Boolean
@@ -395,7 +395,7 @@ Partial Public Class frmMain
             SerialPort1.DiscardInBuffer()
             SerialPort1.DiscardOutBuffer()
 
-            btnConnect = False
+            ConnectToBootloader = False
             Dim BufTimer As Single
             For i = 1 To 20
                 Application.DoEvents()
@@ -429,7 +429,7 @@ Partial Public Class frmMain
 
                 If idx > 0 Then
                     Connected = True
-                    btnConnect = True
+                    ConnectToBootloader = True
                     Exit For
                 End If
             Next
@@ -441,10 +441,10 @@ Partial Public Class frmMain
                 SerialPort1.Close()
 
                 Msgs.Text = Msgs.Text & "Not Connected"
-                btnConnect = False
+                ConnectToBootloader = False
             Else
                 Msgs.Text = Msgs.Text & "Connected" & vbCrLf
-                btnConnect = True
+                ConnectToBootloader = True
             End If
 
         End With
@@ -956,14 +956,14 @@ L3:
         Loop
 
         Dim charBuffer2(1) As Char
-        Dim RxString2 As String
+        Dim versionDigits As String
         charBuffer2 = RxString.ToCharArray(6, 2)
         'string for the for first value
-        RxString2 = New String(charBuffer2)
+        versionDigits = New String(charBuffer2)
 
         ' Shows the two hex digits of the third reply byte as "digit.digit", so "12" becomes
         ' "1.2".
-        FWver.Text = Mid(RxString2, 1, 1) + "." + Mid(RxString2, 2, 1)
+        FWver.Text = Mid(versionDigits, 1, 1) + "." + Mid(versionDigits, 2, 1)
 
         SerialTransmissionFlag = False
 

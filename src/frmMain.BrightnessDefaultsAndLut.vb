@@ -30,49 +30,49 @@ Partial Public Class frmMain
         If AccessingSerialPort = True Then Exit Sub
         If IsProductSelected() = False Then Exit Sub
 
-        Dim Val As Integer
-        Val = e.NewValue
+        Dim value As Integer
+        value = e.NewValue
 
         AccessingSerialPort = True
 
         Select Case DUT
 
             Case "REV2"
-                ' On REV2 and 3D the brightness scale is inverted, e.g. slider 200 sends 55; Val
+                ' On REV2 and 3D the brightness scale is inverted, e.g. slider 200 sends 55; value
                 ' is reassigned, so txtBRT2 below shows the sent value, not the slider position.
-                Val = 255 - Val
-                SetVBHSVGA(Val)
+                value = 255 - value
+                SetVBHSVGA(value)
             Case "3D"
-                Val = 255 - Val
-                SetVBHSVGA(Val)
+                value = 255 - value
+                SetVBHSVGA(value)
 
             Case "VGA"
-                WriteRegister(16, Val)
+                WriteRegister(16, value)
                 txtBoxArray(16).Text = ReadRegister(16)
 
             Case "SXGA"
-                WriteRegisterSXGA(16, Val)
+                WriteRegisterSXGA(16, value)
                 txtBoxArray(16).Text = ReadRegisterSXGA(16)
 
             Case "WUXGA"
-                WriteRegister(20, Val)
+                WriteRegister(20, value)
                 txtBoxArray(20).Text = ReadRegister(20)
 
             Case "XGA"
-                WriteRegister(27, Val)
+                WriteRegister(27, value)
                 txtBoxArray(27).Text = ReadRegister(27)
 
             Case "SXGA096"
 
-                WriteRegister(19, Val)
+                WriteRegister(19, value)
                 txtBoxArray(19).Text = ReadRegister(19)
 
             Case "DSVGA"
-                WriteRegister(21, Val)
+                WriteRegister(21, value)
                 txtBoxArray(21).Text = ReadRegister(21)
 
         End Select
-        txtBRT2.Text = Val
+        txtBRT2.Text = value
 
 
         AccessingSerialPort = False
@@ -89,46 +89,46 @@ Partial Public Class frmMain
         If AccessingSerialPort = True Then Exit Sub
         If IsProductSelected() = False Then Exit Sub
 
-        Dim Val As Integer
-        Val = e.NewValue
+        Dim value As Integer
+        value = e.NewValue
 
         AccessingSerialPort = True
 
         Select Case DUT
 
             Case "REV2"
-                SetVCOMSVGA(Val)
+                SetVCOMSVGA(value)
 
             Case "3D"
-                SetVCOMSVGA(Val)
+                SetVCOMSVGA(value)
 
             Case "VGA"
-                WriteRegister(15, Val)
+                WriteRegister(15, value)
                 txtBoxArray(15).Text = ReadRegister(15)
 
             Case "SXGA"
-                WriteRegisterSXGA(15, Val)
+                WriteRegisterSXGA(15, value)
                 txtBoxArray(15).Text = ReadRegisterSXGA(15)
 
             Case "WUXGA"
-                WriteRegister(19, Val)
+                WriteRegister(19, value)
                 txtBoxArray(19).Text = ReadRegister(19)
 
             Case "XGA"
-                WriteRegister(26, Val)
+                WriteRegister(26, value)
                 txtBoxArray(26).Text = ReadRegister(26)
 
             Case "SXGA096"
 
-                WriteRegister(18, Val)
+                WriteRegister(18, value)
                 txtBoxArray(18).Text = ReadRegister(18)
 
             Case "DSVGA"
-                WriteRegister(20, Val)
+                WriteRegister(20, value)
                 txtBoxArray(20).Text = ReadRegister(20)
         End Select
 
-        txtBRT1.Text = Val
+        txtBRT1.Text = value
 
         AccessingSerialPort = False
 
@@ -385,10 +385,10 @@ Partial Public Class frmMain
 
     Private Sub btnWriteDefaultsFile_Click(sender As Object, e As EventArgs) Handles btnWriteFile.Click
 
-        Dim strAns As DialogResult
-        strAns = MessageBox.Show("Are you sure about changing default registers?", "Important Question", MessageBoxButtons.YesNo)
+        Dim answer As DialogResult
+        answer = MessageBox.Show("Are you sure about changing default registers?", "Important Question", MessageBoxButtons.YesNo)
 
-        If strAns = DialogResult.No Then
+        If answer = DialogResult.No Then
             Exit Sub
         End If
 
@@ -481,7 +481,7 @@ Partial Public Class frmMain
     Private Sub OpenFileLUT(ByVal color As Byte)
 
         Dim result As DialogResult
-        Dim str As Integer = 1 'We dont start with 0
+        Dim gammaBox As Integer = 1 'We dont start with 0
         Dim fin As Integer = 2
         Dim Path As String = ""
         Dim GC As Integer
@@ -526,13 +526,13 @@ Partial Public Class frmMain
                 ' the file.
                 If I = fin - 1 Then
                     If color = 1 Then
-                        BlueGammaArray(str).Text = ar(I).Trim
+                        BlueGammaArray(gammaBox).Text = ar(I).Trim
                     Else
                         If color = 2 Then
-                            txtBoxGammaArray(str).Text = ar(I).Trim
+                            txtBoxGammaArray(gammaBox).Text = ar(I).Trim
                         Else
                             If color = 4 Then
-                                RedGammaArray(str).Text = ar(I).Trim
+                                RedGammaArray(gammaBox).Text = ar(I).Trim
                             End If
                         End If
                     End If
@@ -540,7 +540,7 @@ Partial Public Class frmMain
 
                     Thread.Sleep(5)
                     fin = fin * 2
-                    str = str + 1
+                    gammaBox = gammaBox + 1
 
                 End If
 
@@ -603,23 +603,23 @@ Partial Public Class frmMain
             SerialPort1.Open()
         End If
 
-        Dim str(9) As Byte
+        Dim cmdBuffer(9) As Byte
 
         ' A 9-byte frame: three header bytes, address, data high, data low, table ID, then LF and
         ' CR; the second header byte differs from the one in WriteLUTvalue.
-        str(0) = &H43
-        str(1) = &H4B
-        str(2) = &H4F
-        str(3) = RegAddr  'where are we writting LUT
-        str(4) = dataH
-        str(5) = dataL
-        str(6) = tbl    'tbl to wich we wrtiting
-        str(7) = &HA
-        str(8) = &HD
+        cmdBuffer(0) = &H43
+        cmdBuffer(1) = &H4B
+        cmdBuffer(2) = &H4F
+        cmdBuffer(3) = RegAddr  'where are we writting LUT
+        cmdBuffer(4) = dataH
+        cmdBuffer(5) = dataL
+        cmdBuffer(6) = tbl    'tbl to wich we wrtiting
+        cmdBuffer(7) = &HA
+        cmdBuffer(8) = &HD
 
 
         RxString = "" 'clears string
-        SerialPort1.Write(str, 0, 9)
+        SerialPort1.Write(cmdBuffer, 0, 9)
 
         ' DoEvents lets the serial receive handler and the UI run while this call waits.
         Application.DoEvents()
@@ -650,7 +650,7 @@ Partial Public Class frmMain
 
     End Function
 
-    Private Sub ReadBlueLUTbtn(sender As Object, e As EventArgs) Handles ReadBlueLUT.Click
+    Private Sub ReadBlueLUT_Click(sender As Object, e As EventArgs) Handles ReadBlueLUT.Click
 
 
         OpenFileLUT(1)
@@ -692,21 +692,21 @@ Partial Public Class frmMain
             SerialPort1.Open()
         End If
 
-        Dim str(9) As Byte
+        Dim cmdBuffer(9) As Byte
 
-        str(0) = &H43
-        str(1) = &H4C
-        str(2) = &H4F
-        str(3) = RegAddr  'where are we writting LUT
-        str(4) = dataH
-        str(5) = dataL
-        str(6) = tbl    'tbl to wich we wrtiting
-        str(7) = &HA
-        str(8) = &HD
+        cmdBuffer(0) = &H43
+        cmdBuffer(1) = &H4C
+        cmdBuffer(2) = &H4F
+        cmdBuffer(3) = RegAddr  'where are we writting LUT
+        cmdBuffer(4) = dataH
+        cmdBuffer(5) = dataL
+        cmdBuffer(6) = tbl    'tbl to wich we wrtiting
+        cmdBuffer(7) = &HA
+        cmdBuffer(8) = &HD
 
 
         RxString = "" 'clears string
-        SerialPort1.Write(str, 0, 9)
+        SerialPort1.Write(cmdBuffer, 0, 9)
 
         Application.DoEvents()
 
@@ -768,8 +768,8 @@ Partial Public Class frmMain
         Dim ReadAddr As Boolean
 
         Dim toConnect As Boolean
-        ' btnConnect must return True or reading stops before anything is sent.
-        toConnect = btnConnect()
+        ' ConnectToBootloader must return True or reading stops before anything is sent.
+        toConnect = ConnectToBootloader()
 
         Application.DoEvents()
 

@@ -24,9 +24,9 @@ Partial Public Class frmMain
     Private Sub btnReadEEPROM_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnReadEEPROM.Click
         If (IsProductSelected() = False) Then Return
 
-        Dim fromPC(256) As String
+        Dim eepromValues(256) As String
         Dim RegisterString As String
-        Dim registerLoopVariable, vgnArrayIndex, gammaArrayIndex As Integer
+        Dim address, vgnArrayIndex, gammaArrayIndex As Integer
         Dim tempByte As Byte
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
         DisableBtns()
@@ -41,114 +41,114 @@ Partial Public Class frmMain
         ' Address layout: 0-4 serial, 5-10 lot, 11-14 wafer, 15 reserved, 16-81 register defaults,
         ' 83-84 FPGA, 85-116 VGN, 117-134 gamma, 137 month, 138 day, 139-140 year, 142-143 slope,
         ' 144-145 intercept; the other addresses in this range match no branch and are not read.
-        For registerLoopVariable = 0 To 147
+        For address = 0 To 147
             ' Address 0 is read once more here and the result discarded, before the read on the
             ' next line that is kept.
-            If (registerLoopVariable = 0) Then Chr(ReadOLEDSerial(registerLoopVariable))
-            If registerLoopVariable < 5 Then
-                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+            If (address = 0) Then Chr(ReadOLEDSerial(address))
+            If address < 5 Then
+                RegisterString = Chr(ReadOLEDSerial(address))
                 txtNumSerial.Text &= RegisterString
-                fromPC(registerLoopVariable) = Asc(RegisterString)
-                Msgs.Text &= registerLoopVariable & "  SN: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+                eepromValues(address) = Asc(RegisterString)
+                Msgs.Text &= address & "  SN: " & eepromValues(address) & ",  " & RegisterString & vbCr & vbLf
             End If
-            If registerLoopVariable > 4 And registerLoopVariable < 11 Then
-                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+            If address > 4 And address < 11 Then
+                RegisterString = Chr(ReadOLEDSerial(address))
                 txtNumLot.Text &= RegisterString
-                fromPC(registerLoopVariable) = Asc(RegisterString)
-                Msgs.Text &= registerLoopVariable & "  LOT: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+                eepromValues(address) = Asc(RegisterString)
+                Msgs.Text &= address & "  LOT: " & eepromValues(address) & ",  " & RegisterString & vbCr & vbLf
             End If
-            If registerLoopVariable > 10 And registerLoopVariable < 15 Then
-                RegisterString = Chr(ReadOLEDSerial(registerLoopVariable))
+            If address > 10 And address < 15 Then
+                RegisterString = Chr(ReadOLEDSerial(address))
                 txtNumWafer.Text &= RegisterString
-                fromPC(registerLoopVariable) = Asc(RegisterString)
-                Msgs.Text &= registerLoopVariable & "  WAFER: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
+                eepromValues(address) = Asc(RegisterString)
+                Msgs.Text &= address & "  WAFER: " & eepromValues(address) & ",  " & RegisterString & vbCr & vbLf
             End If
-            If registerLoopVariable = 15 Then
-                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
-                fromPC(registerLoopVariable) = RegisterString
-                Msgs.Text &= registerLoopVariable & "  RESV: " & fromPC(registerLoopVariable) & ",  " & RegisterString & vbCr & vbLf
-            End If
-
-            If registerLoopVariable > 15 And registerLoopVariable < 82 Then
-                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
-                txtBoxArray(registerLoopVariable - 16).Text = RegisterString
-                txtBoxChangeBackColor(registerLoopVariable - 16)
-                fromPC(registerLoopVariable) = RegisterString
-
-
-                Msgs.Text &= registerLoopVariable & ": " & modDefaultRegisters.DefaultRegNames(registerLoopVariable - 16) & ": " & RegisterString & ",  " & vbCr & vbLf
+            If address = 15 Then
+                RegisterString = ReadOLEDEEPROM(address)
+                eepromValues(address) = RegisterString
+                Msgs.Text &= address & "  RESV: " & eepromValues(address) & ",  " & RegisterString & vbCr & vbLf
             End If
 
-            If (registerLoopVariable > 82 And registerLoopVariable < 85) Then
-                RegisterString = ReadOLEDEEPROM(registerLoopVariable)
-                fromPC(registerLoopVariable) = RegisterString
+            If address > 15 And address < 82 Then
+                RegisterString = ReadOLEDEEPROM(address)
+                txtBoxArray(address - 16).Text = RegisterString
+                txtBoxChangeBackColor(address - 16)
+                eepromValues(address) = RegisterString
+
+
+                Msgs.Text &= address & ": " & modDefaultRegisters.DefaultRegNames(address - 16) & ": " & RegisterString & ",  " & vbCr & vbLf
+            End If
+
+            If (address > 82 And address < 85) Then
+                RegisterString = ReadOLEDEEPROM(address)
+                eepromValues(address) = RegisterString
                 ' Addresses 83 and 84 land in FPGA boxes 2 and 3.
-                txtBoxFPGAArray(registerLoopVariable - 81).Text = RegisterString
-                Msgs.Text &= registerLoopVariable & "  FPGA, " & RegisterString & vbCr & vbLf
+                txtBoxFPGAArray(address - 81).Text = RegisterString
+                Msgs.Text &= address & "  FPGA, " & RegisterString & vbCr & vbLf
             End If
 
-            If (registerLoopVariable > 84 And registerLoopVariable < 117) Then
-                If (registerLoopVariable = 85) Then vgnArrayIndex = 0
+            If (address > 84 And address < 117) Then
+                If (address = 85) Then vgnArrayIndex = 0
                 ' The odd address holds the high byte, kept in tempByte until the even address
                 ' after it supplies the low byte, e.g. 04 then 00 gives 4 * 256 + 0 = 1024.
-                If (registerLoopVariable Mod 2 = 1) Then ' for odd numbered registers (even indexed)
-                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                    fromPC(registerLoopVariable) = CStr(tempByte)
+                If (address Mod 2 = 1) Then ' for odd numbered registers (even indexed)
+                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(address)))
+                    eepromValues(address) = CStr(tempByte)
                 Else
-                    RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                    RegisterString = ReadOLEDEEPROM(address)
                     ' The range holds 16 values but only the first 8 have boxes; later even
                     ' addresses are logged and not shown.
                     If (vgnArrayIndex < 8) Then
                         txtBoxVGNArray(vgnArrayIndex).Text = CStr(tempByte * 256 + Hex2Dec(RegisterString))
                         vgnArrayIndex += 1
                     End If
-                    fromPC(registerLoopVariable) = RegisterString
+                    eepromValues(address) = RegisterString
                 End If
-                Msgs.Text &= registerLoopVariable & "  VGN: " & fromPC(registerLoopVariable) & ",  " & vbCr & vbLf
+                Msgs.Text &= address & "  VGN: " & eepromValues(address) & ",  " & vbCr & vbLf
             End If
 
-            If (registerLoopVariable > 116 And registerLoopVariable < 135) Then
+            If (address > 116 And address < 135) Then
                 ' vgnArrayIndex is reused as a step counter, reset at 117 so that even counts
                 ' (117, 119, ...) read the high byte and odd counts the low byte.
-                If (registerLoopVariable = 117) Then vgnArrayIndex = 0
+                If (address = 117) Then vgnArrayIndex = 0
                 If ((vgnArrayIndex Mod 2) = 1) Then
-                    RegisterString = ReadOLEDEEPROM(registerLoopVariable)
+                    RegisterString = ReadOLEDEEPROM(address)
                     ' tempByte still holds the high byte read at the previous address.
                     txtBoxGammaArray(gammaArrayIndex).Text = CStr(tempByte * 256 + Hex2Dec(RegisterString))
                     gammaArrayIndex += 1
-                    fromPC(registerLoopVariable) = RegisterString
+                    eepromValues(address) = RegisterString
                 Else
-                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                    fromPC(registerLoopVariable) = CStr(tempByte)
+                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(address)))
+                    eepromValues(address) = CStr(tempByte)
                 End If
                 vgnArrayIndex += 1
-                Msgs.Text &= registerLoopVariable & "  GAMMA: " & fromPC(registerLoopVariable) & ",  " & vbCr & vbLf
+                Msgs.Text &= address & "  GAMMA: " & eepromValues(address) & ",  " & vbCr & vbLf
             End If
 
-            If (registerLoopVariable = 137) Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & " MONTH: " & CStr(tempByte) & ",  " & vbCr & vbLf
-            ElseIf registerLoopVariable = 138 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & "  DAY: " & CStr(tempByte) & ",  " & vbCr & vbLf
-            ElseIf registerLoopVariable > 138 And registerLoopVariable < 141 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & "  YEAR: " & CStr(tempByte) & ",  " & vbCr & vbLf
-            ElseIf registerLoopVariable > 141 And registerLoopVariable < 144 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & "  SLOPE: " & CStr(tempByte) & ",  " & vbCr & vbLf
-            ElseIf registerLoopVariable = 144 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
-            ElseIf registerLoopVariable = 145 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(registerLoopVariable)))
-                fromPC(registerLoopVariable) = CStr(tempByte)
-                Msgs.Text &= registerLoopVariable & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            If (address = 137) Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & " MONTH: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf address = 138 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & "  DAY: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf address > 138 And address < 141 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & "  YEAR: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf address > 141 And address < 144 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & "  SLOPE: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf address = 144 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
+            ElseIf address = 145 Then
+                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                eepromValues(address) = CStr(tempByte)
+                Msgs.Text &= address & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
             End If
             ' DoEvents after each address keeps the form repainting during the long read.
             Application.DoEvents()
@@ -206,8 +206,8 @@ Partial Public Class frmMain
     ''' then sends the save command.
     ''' </summary>
     Private Sub EEPROMWrite()
-        Dim registerLoopVariable As Byte
-        Dim CmdByte As Byte = 0
+        Dim address As Byte
+        Dim boxIndex As Byte = 0
         Dim ByteArray(9) As Byte
 
         If SerialPort1.IsOpen = False Then SerialPort1.Open()
@@ -245,16 +245,16 @@ Partial Public Class frmMain
         System.Threading.Thread.Sleep(100)
 
         'UDP. Serial Information
-        For registerLoopVariable = 0 To 4
+        For address = 0 To 4
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
             ' Text positions are 1-based, so address 0 takes character 1 and address 4 character
             ' 5; a shorter serial makes Mid$ return an empty string and Asc raises an error.
-            ByteArray(5) = Asc(Mid$(txtNumSerial.Text, registerLoopVariable + 1, 1))
+            ByteArray(5) = Asc(Mid$(txtNumSerial.Text, address + 1, 1))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -270,16 +270,16 @@ Partial Public Class frmMain
             Loop
         Next
         'UDP. Lot Information
-        For registerLoopVariable = 5 To 10
+        For address = 5 To 10
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
             ' The lot box starts with "L2" when filled by the EEPROM read, so address 5 takes
             ' character 3 and address 10 character 8, skipping that prefix.
-            ByteArray(5) = Asc(Mid$(txtNumLot.Text, registerLoopVariable - 2, 1))
+            ByteArray(5) = Asc(Mid$(txtNumLot.Text, address - 2, 1))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -295,15 +295,15 @@ Partial Public Class frmMain
             Loop
         Next
         'UDP. Wafer Information
-        For registerLoopVariable = 11 To 14
+        For address = 11 To 14
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
             ' Address 11 takes wafer character 1 and address 14 character 4.
-            ByteArray(5) = Asc(Mid$(txtNumWafer.Text, registerLoopVariable - 10, 1))
+            ByteArray(5) = Asc(Mid$(txtNumWafer.Text, address - 10, 1))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -319,14 +319,14 @@ Partial Public Class frmMain
             Loop
         Next
         'UDP 16->81
-        For registerLoopVariable = 16 To 81
+        For address = 16 To 81
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
-            ByteArray(5) = Hex2Dec(txtBoxArray(registerLoopVariable - 16).Text)
+            ByteArray(5) = Hex2Dec(txtBoxArray(address - 16).Text)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -343,15 +343,15 @@ Partial Public Class frmMain
         Next
 
         'FPGA boxes 2-3 -> 83-84
-        CmdByte = 2
-        For registerLoopVariable = 83 To 84
+        boxIndex = 2
+        For address = 83 To 84
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
-            ByteArray(5) = Hex2Dec(txtBoxFPGAArray(CmdByte).Text)
+            ByteArray(5) = Hex2Dec(txtBoxFPGAArray(boxIndex).Text)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -366,24 +366,24 @@ Partial Public Class frmMain
                 If (_100msCounter > 12) Then Return
             Loop
 
-            CmdByte += 1
+            boxIndex += 1
         Next
 
         '1024-4096. Loop increments by 2...will cause the counter to jump/skip a count
         'so keep a counter for EEPROM in this for-loop
-        CmdByte = 0
+        boxIndex = 0
         ' Each VGN value spans two addresses, high byte at the odd address and low byte at the
         ' next; Step 2 from 85 to 100 covers 8 values.
-        For registerLoopVariable = 85 To 100 Step 2
+        For address = 85 To 100 Step 2
 
             ByteArray(0) = Asc("C")
             ByteArray(1) = Asc("w")
             ByteArray(2) = Asc("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
             ' For 1024 the high byte is Fix(1024 / 256) = 4 and the low byte 1024 Mod 256 = 0; a
             ' value above 65535 gives a high byte over 255, which does not fit in a Byte.
-            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(CmdByte).Text) / 256))
+            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(boxIndex).Text) / 256))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -401,9 +401,9 @@ Partial Public Class frmMain
             ByteArray(0) = Asc("C")
             ByteArray(1) = Asc("w")
             ByteArray(2) = Asc("1")
-            ByteArray(3) = registerLoopVariable + 1
+            ByteArray(3) = address + 1
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(CmdByte).Text) Mod 256))
+            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(boxIndex).Text) Mod 256))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -417,18 +417,18 @@ Partial Public Class frmMain
                 Application.DoEvents()
                 If (_100msCounter > 12) Then Return
             Loop
-            CmdByte += 1
+            boxIndex += 1
         Next
-        CmdByte = 0
+        boxIndex = 0
         '17665-17687. Only up to register 134
-        For registerLoopVariable = 117 To 134 Step 2
+        For address = 117 To 134 Step 2
 
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable
+            ByteArray(3) = address
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(CmdByte).Text) / 256))
+            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(boxIndex).Text) / 256))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -446,9 +446,9 @@ Partial Public Class frmMain
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("w")
             ByteArray(2) = AscW("1")
-            ByteArray(3) = registerLoopVariable + 1
+            ByteArray(3) = address + 1
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(CmdByte).Text) Mod 256))
+            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(boxIndex).Text) Mod 256))
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -462,7 +462,7 @@ Partial Public Class frmMain
                 Application.DoEvents()
                 If (_100msCounter > 12) Then Return
             Loop
-            CmdByte += 1
+            boxIndex += 1
         Next
 
         'Date
@@ -594,7 +594,7 @@ Partial Public Class frmMain
             If (_100msCounter > 12) Then Return
         Loop
         'Save EEPROM
-        For registerLoopVariable = 0 To 1
+        For address = 0 To 1
             ByteArray(0) = AscW("C")
             ByteArray(1) = AscW("q")
             ByteArray(2) = AscW("1")

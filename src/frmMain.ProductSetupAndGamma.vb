@@ -791,7 +791,7 @@ Partial Public Class frmMain
         EnableBtns()
     End Sub
 
-    Private Sub btnVGNRead_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVGNRead.Click
+    Private Sub btnVGNRead_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnVGNRead.Click
         If (IsProductSelected() = False) Then Exit Sub
         DisableBtns()
         If (SerialPort1.IsOpen = False) Then SerialPort1.Open()

@@ -8,7 +8,7 @@ Imports System.Security.Cryptography
 Partial Public Class frmMain
     Inherits System.Windows.Forms.Form
 
-    Dim myPort As Array
+    Dim portNames As Array
 
     Private lblArray() As Label
     Private lblFPGAArray() As Label
@@ -346,12 +346,12 @@ Partial Public Class frmMain
     Private Sub PollAvailableSerialPorts()
 
         Me.cmbPort.Items.Clear()
-        myPort = IO.Ports.SerialPort.GetPortNames()
+        portNames = IO.Ports.SerialPort.GetPortNames()
 
         ' With no ports, GetPortNames returns an empty array, UBound is -1 and the loop does not
         ' run.
-        For n = 0 To UBound(myPort, 1)
-            Me.cmbPort.Items.Add(myPort(n))
+        For n = 0 To UBound(portNames, 1)
+            Me.cmbPort.Items.Add(portNames(n))
         Next
 
     End Sub
