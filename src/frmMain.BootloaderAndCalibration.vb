@@ -67,8 +67,7 @@ Partial Public Class frmMain
                     ' 1 KB block number, 0 to 63, and byteLow comes out 0. For example, i = &H2C00
                     ' gives byteHigh 11 and byteLow 0.
                     byteHigh = i \ 1024
-                    ByteLowAboveFF = i - byteHigh * 1024
-                    byteLow = ByteLowAboveFF
+                    byteLow = i - byteHigh * 1024
                 Else
                     byteLow = i
                 End If
@@ -128,8 +127,7 @@ Partial Public Class frmMain
                 'calc high and low byte
                 If i > &HFF& Then
                     byteHigh = i \ &H100&
-                    ByteLowAboveFF = i - byteHigh * &H100&
-                    byteLow = ByteLowAboveFF
+                    byteLow = i - byteHigh * &H100&
                 Else
                     byteHigh = 0
                     byteLow = i
@@ -200,7 +198,6 @@ Partial Public Class frmMain
         Dim cmdBuffer(3) As Byte
         Dim SectionAddress As Byte
         Dim SectionCount As Integer
-        Dim ByteLowAboveFF As Byte
 
         MEM_START = &H100
         MEM_END = &HFFFF
@@ -251,8 +248,7 @@ Partial Public Class frmMain
                         ' byteHigh &H1A and byteLow &H40. The last row starts at &HFFFF - 63 =
                         ' &HFFC0, so byteHigh never exceeds &HFF.
                         byteHigh = i \ &H100
-                        ByteLowAboveFF = i - byteHigh * &H100
-                        byteLow = ByteLowAboveFF
+                        byteLow = i - byteHigh * &H100
                     Else
                         byteLow = i
                     End If
@@ -348,7 +344,7 @@ Partial Public Class frmMain
             ProgramFileTextBox.Text = OpenFileDialog1.FileName
             ' The file is loaded into mem before the port is touched, so a bad file stops here
             ' without sending anything to the target.
-            If Not LoadHexFile((OpenFileDialog1.FileName)) Then Exit Sub
+            If Not LoadHexFile(OpenFileDialog1.FileName) Then Exit Sub
         End With
 
         ' ConnectToBootloader closes and reopens the port itself, so this Open only keeps the port
@@ -372,7 +368,6 @@ Partial Public Class frmMain
 
     Private Function ConnectToBootloader() As Boolean
         Dim i As Integer
-        Dim idx As Integer
         Dim Connected As Boolean
         Dim BootString As String
         Dim ByteBuffer(1) As Byte
@@ -425,9 +420,7 @@ Partial Public Class frmMain
                 Loop
                 Msgs.Text = Msgs.Text & i & vbTab
 
-                idx = InStr(BootString, "A")
-
-                If idx > 0 Then
+                If InStr(BootString, "A") > 0 Then
                     Connected = True
                     ConnectToBootloader = True
                     Exit For
@@ -454,7 +447,6 @@ Partial Public Class frmMain
     Public Function LoadHexFile(ByVal name As String) As Boolean
         Dim FileNum As Long
         Dim Text As String
-        Dim Data As String
         Dim address As Long
         Dim i As Long
         Dim PrevAddr As Long
@@ -490,16 +482,11 @@ Partial Public Class frmMain
             ' data) ends the read; segment 0000 goes on to Case 4 below.
             If InStr(Text, ":02000004", CompareMethod.Text) > 0 And Mid(Text, 10, 4) <> "0000" Then
 
-                Text = Text
-
                 Exit While
 
 
                 'if begins with : then Hex Data line ":100000000333034A15669635802F"
             ElseIf LSet(Text, 1) = ":" Then
-
-                'keep a copy of the line
-                Data = Text
 
                 'ignore :
                 Text = Mid(Text, 2)
@@ -582,7 +569,6 @@ L3:
         End If
         DisableBtns()
         Dim OffsetValue As Double
-        Dim InitialTempReading As Integer
         Dim i As Integer
         Dim RectifiedOffsetValue As String
         Dim SavedReg2 As String
@@ -602,10 +588,9 @@ L3:
 
         'write registers to make the changes effective
         For i = 0 To DUTRegistersCount - 1
-            ' The extra parentheses pass i by value, so WriteRegister cannot change the loop
-            ' counter even if its parameter is ByRef. Every register 0 to DUTRegistersCount - 1 is
-            ' rewritten from its text box, not only 2, 20, 21 and 22.
-            WriteRegister((i), CInt(Hex2Dec(txtBoxArray(i).Text)))
+            ' Every register 0 to DUTRegistersCount - 1 is rewritten from its text box, not only 2,
+            ' 20, 21 and 22.
+            WriteRegister(i, Hex2Dec(txtBoxArray(i).Text))
         Next i
 
         System.Windows.Forms.Application.DoEvents()
@@ -615,27 +600,25 @@ L3:
         For i = 0 To DUTRegistersCount - 1
 
             txtBoxArray(i).Text = ""
-            txtBoxArray(i).Text = ReadRegister((i))
+            txtBoxArray(i).Text = ReadRegister(i)
         Next i
         System.Threading.Thread.Sleep(3000) 'allow for settlement of reads
         System.Windows.Forms.Application.DoEvents()
         txtSoftMesg.Text = txtSoftMesg.Text + "Reading Temperature Register." & vbCrLf
         ' The return value of this read is discarded. The offset below is computed from
         ' txtBoxArray(23), which the loop above filled, so DUTRegistersCount must be at least 24.
-        ReadRegister((23))
+        ReadRegister(23)
 
         ' The offset is 1.82 * calibration temperature + 109 - register 23. For example, 25 °C
         ' with a reading of 150 gives 45.5 + 109 - 150 = 4.5, and CInt rounds that half to even,
         ' giving 4.
-        InitialTempReading = Hex2Dec(txtBoxArray(23).Text)
-
         ' Calculating offset value
-        OffsetValue = 1.82 * CInt(txtCalibrationTemperature.Text) + 109 - CDbl(Hex2Dec(txtBoxArray(23).Text))
+        OffsetValue = 1.82 * CInt(txtCalibrationTemperature.Text) + 109 - Hex2Dec(txtBoxArray(23).Text)
 
         'set stuff back to default (i.e. turn the display ON)
         For i = 0 To DUTRegistersCount - 1
             txtBoxArray(i).Text = ""
-            txtBoxArray(i).Text = ReadRegister((i))
+            txtBoxArray(i).Text = ReadRegister(i)
         Next i
         txtSoftMesg.Text = "Calculating Temperature Offset Value." & vbCrLf
 
@@ -650,7 +633,7 @@ L3:
 
         'write registers to make the changes effective
         For i = 0 To DUTRegistersCount - 1
-            WriteRegister((i), CInt(Hex2Dec(txtBoxArray(i).Text)))
+            WriteRegister(i, Hex2Dec(txtBoxArray(i).Text))
         Next i
         System.Windows.Forms.Application.DoEvents()
         txtSoftMesg.Text = txtSoftMesg.Text + "Updating Temperature Registers." & vbCrLf
@@ -661,7 +644,7 @@ L3:
         For i = 0 To DUTRegistersCount - 1
 
             txtBoxArray(i).Text = ""
-            txtBoxArray(i).Text = ReadRegister((i))
+            txtBoxArray(i).Text = ReadRegister(i)
         Next i
 
 
@@ -684,7 +667,7 @@ L3:
         'read the registers
         For i = 0 To DUTRegistersCount - 1
 
-            txtBoxArray(i).Text = ReadRegister((i))
+            txtBoxArray(i).Text = ReadRegister(i)
         Next i
 
         txtCurrentTemp.Text = Format(((Hex2Dec(txtBoxArray(23).Text)) * 140 / 255) - 60, "##.##")
@@ -740,20 +723,14 @@ L3:
         ' With RxString written as space-separated hex pairs like "0A 0D", index 6 starts the
         ' third pair and index 9 the fourth. A reply shorter than 11 characters makes ToCharArray
         ' throw. The result is fourth + third * 256, so "01" and "2C" give 44 + 256 = 300.
-        Dim rxData As String
-        Dim temp As String
 
         'first two characters
         charBuffer = RxString.ToCharArray(6, 2)
         'next two characters
         charBuffer2 = RxString.ToCharArray(9, 2)
-        'string for the first value
-        temp = New String(charBuffer)
-        'string for the next value
-        rxData = New String(charBuffer2)
 
         'convert values to decimal
-        A2Ddata.Text = (Hex2Dec(rxData) + (Hex2Dec(temp) * 256))
+        A2Ddata.Text = (Hex2Dec(New String(charBuffer2)) + (Hex2Dec(New String(charBuffer)) * 256))
 
         SerialTransmissionFlag = False
 
@@ -775,11 +752,6 @@ L3:
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-
-        Dim charBuffer(1) As Char
-        Dim charBuffer2(1) As Char
-        Dim AdValue As String
-        Dim ByteString As String
 
         SerialTransmissionFlag = True        'By setting this flag, the normal serial event handler is disabled
 
@@ -817,31 +789,16 @@ L3:
 
         Loop
 
-        'Convert rxbyte array to 2 LSB Hex value
-        '@25 DEC, LSB A2Ddata = 50, 2nd LSB A2Ddata = 0, raw hex value
-
-        'split rxbyte array into usable string
-
-        'first two characters
-        charBuffer = RxString.ToCharArray(6, 2)
-        'next two characters
-        charBuffer2 = RxString.ToCharArray(9, 2)
-        'string for the first value
-        AdValue = New String(charBuffer)
-        'string for the next value
-        ByteString = New String(charBuffer2)
-
         SerialTransmissionFlag = False
 
     End Sub
 
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         Dim i As Integer
-        Dim ack As String
 
         For i = 0 To 25
 
-            ack = WriteRegister(44, i)
+            WriteRegister(44, i)
             txtBoxChangeBackColor(44)
             System.Windows.Forms.Application.DoEvents()
             System.Threading.Thread.Sleep(10)
@@ -864,54 +821,51 @@ L3:
     Private Sub FixLut()
 
         Dim i As Integer
-        Dim ack As String
-        Dim tempbig As Integer
         Dim templittle As Integer
 
         ' Register 44 selects the entry, and registers 45 and 46 carry its two bytes. All three
         ' are zeroed before and after the table so the last entry written is not left selected.
-        ack = WriteRegister(44, 0)
+        WriteRegister(44, 0)
         txtBoxChangeBackColor(44)
         System.Windows.Forms.Application.DoEvents()
         System.Threading.Thread.Sleep(10)
-        ack = WriteRegister(45, 0)
+        WriteRegister(45, 0)
         txtBoxChangeBackColor(45)
         System.Threading.Thread.Sleep(10)
-        ack = WriteRegister(46, 0)
+        WriteRegister(46, 0)
         txtBoxChangeBackColor(46)
         System.Windows.Forms.Application.DoEvents()
 
         For i = 1 To 255
-            ack = WriteRegister(44, i)
+            WriteRegister(44, i)
             txtBoxChangeBackColor(44)
             System.Windows.Forms.Application.DoEvents()
             System.Threading.Thread.Sleep(10)
 
-            tempbig = i
             ' The division is floating point and CInt-style rounding goes to even. So i = 128
             ' gives 1.5 rounded to 2, i = 42 gives 0.49 rounded to 0, and i = 255 gives 2.99
             ' rounded to 3.
             templittle = i * 3 / 256
-            ack = WriteRegister(45, tempbig)
+            WriteRegister(45, i)
             txtBoxChangeBackColor(45)
             System.Threading.Thread.Sleep(10)
-            ack = WriteRegister(46, templittle)
+            WriteRegister(46, templittle)
             txtBoxChangeBackColor(46)
             System.Windows.Forms.Application.DoEvents()
         Next i
 
-        ack = WriteRegister(44, 0)
+        WriteRegister(44, 0)
         txtBoxChangeBackColor(44)
         System.Windows.Forms.Application.DoEvents()
         System.Threading.Thread.Sleep(10)
-        ack = WriteRegister(45, 0)
+        WriteRegister(45, 0)
         txtBoxChangeBackColor(45)
         System.Threading.Thread.Sleep(10)
-        ack = WriteRegister(46, 0)
+        WriteRegister(46, 0)
         txtBoxChangeBackColor(46)
 
         System.Windows.Forms.Application.DoEvents()
-        ack = WriteRegister(47, &HF)
+        WriteRegister(47, &HF)
         txtBoxChangeBackColor(47)
         System.Threading.Thread.Sleep(10)
 
@@ -1009,12 +963,6 @@ L3:
             End If
 
         Loop
-
-        Dim charBuffer2(1) As Char
-        Dim RxString2 As String
-        charBuffer2 = RxString.ToCharArray(6, 2)
-        'string for the for first value
-        RxString2 = New String(charBuffer2)
 
         SerialTransmissionFlag = False
     End Sub
@@ -1208,14 +1156,13 @@ L3:
     Private Sub DecodeProductID(ByVal prodIntID As Byte, ByRef rtnStack As String, ByRef rtnColor As String, ByRef rtnCover As String)
         ' Bits 0 to 2 select the stack, bits 3 to 5 the color, and bits 6 and 7 the cover.
         ' Unlisted codes stay "X". For example, &H4A gives XLS, MW, FO.
-        Dim fullProductID As Byte = prodIntID
         Dim tempBitVal As Byte
         Dim prodStack As String = "X"
         Dim prodColor As String = "X"
         Dim prodCover As String = "X"
 
         'get STACK
-        tempBitVal = fullProductID And &H7
+        tempBitVal = prodIntID And &H7
         If (tempBitVal = 0) Then
             prodStack = "XL"
         ElseIf (tempBitVal = 1) Then
@@ -1229,7 +1176,7 @@ L3:
         End If
 
         'get COLOR
-        tempBitVal = (fullProductID And &H38) >> 3
+        tempBitVal = (prodIntID And &H38) >> 3
         ' Color code 0 depends on the stack, so the stack must be decoded first.
         If (tempBitVal = 0 And prodStack = "ULT") Then
             prodColor = "DP"
@@ -1247,7 +1194,7 @@ L3:
 
 
         'get COVER
-        tempBitVal = (fullProductID And &HC0) >> 6
+        tempBitVal = (prodIntID And &HC0) >> 6
         ' Cover code 3 has no name and stays "X".
         If (tempBitVal = 0) Then
             prodCover = "GL"
@@ -1266,18 +1213,13 @@ L3:
     Private Sub WriteCorrectionFactor()
         'This sub writes the correction factor to the PIC LUT and eeprom
 
-        Dim isCFFileOpened As Boolean
-        Dim productSelected As Boolean
-
         ' Both early exits come before DisableBtns, so no path leaves the buttons disabled.
-        isCFFileOpened = OpenCorrectionFactorFile()
-        If isCFFileOpened = False Then
+        If OpenCorrectionFactorFile() = False Then
             'No need to notify here...handled in the open function
             Exit Sub
         End If
 
-        productSelected = IsProductSelected()
-        If productSelected = False Then
+        If IsProductSelected() = False Then
             Exit Sub
         End If
 
@@ -1298,7 +1240,6 @@ L3:
 
     Private Function OpenCorrectionFactorFile() As Boolean
         Dim FullPath As String = ""
-        Dim buffvar As String = ""
         Dim ReadBuffer As String = ""
 
         'Get the full path of the default file
@@ -1309,7 +1250,6 @@ L3:
         If (System.IO.File.Exists(FullPath) = False) Then
             'File not found!  Use default values (hope thats what we want)
             MessageBox.Show("CorrectionFactor file does not exist. Default values will be used for CF.")
-            FullPath = ""
             OpenCorrectionFactorFile = False
             Exit Function
         End If
@@ -1389,12 +1329,9 @@ L3:
     End Sub
 
     Private Sub FWver_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles FWver.TextChanged
-        Dim text As String
-        text = FWver.Text
-
         ' The comparison is exact and case-sensitive. The version reader writes "x.y", so this
         ' text only appears when it is typed into the box.
-        If text = "devtools" Then
+        If FWver.Text = "devtools" Then
             btnEEPROMWrite.Visible = True
             WRProductIDBtn.Visible = True
             ReadEepromLabel.Visible = True

@@ -232,12 +232,6 @@ Partial Public Class frmMain
 
         DisableBtns()
 
-        Dim strResponse As String
-        Dim strResponses(DUTRegistersCount) As String
-        Dim intReg As Integer
-
-        intReg = 0
-
 
         ' The direction is tracked only in this field and is never read back from the device; it
         ' starts at 0, so the first click writes the "1" settings.
@@ -250,23 +244,23 @@ Partial Public Class frmMain
             Select Case DUT
 
                 Case "REV2"
-                    strResponses(intReg) = WriteRegisterSVGA(10, Hex2Dec("1C"))
-                    strResponses(intReg) = WriteRegisterSVGA(9, Hex2Dec("60"))
+                    WriteRegisterSVGA(10, Hex2Dec("1C"))
+                    WriteRegisterSVGA(9, Hex2Dec("60"))
                 Case "3D"
-                    strResponses(intReg) = WriteRegisterSVGA(10, Hex2Dec("1A"))
-                    strResponses(intReg) = WriteRegisterSVGA(9, Hex2Dec("60"))
+                    WriteRegisterSVGA(10, Hex2Dec("1A"))
+                    WriteRegisterSVGA(9, Hex2Dec("60"))
                 Case "VGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("03"))
+                    WriteRegister(2, Hex2Dec("03"))
                 Case "SXGA"
-                    strResponses(intReg) = WriteRegisterSXGA(2, Hex2Dec("03"))
+                    WriteRegisterSXGA(2, Hex2Dec("03"))
                 Case "WUXGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("03"))
+                    WriteRegister(2, Hex2Dec("03"))
                 Case "XGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("03"))
+                    WriteRegister(2, Hex2Dec("03"))
                 Case "SXGA096"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("03"))
+                    WriteRegister(2, Hex2Dec("03"))
                 Case "DSVGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("03"))
+                    WriteRegister(2, Hex2Dec("03"))
             End Select
 
         Else
@@ -277,26 +271,26 @@ Partial Public Class frmMain
 
             Select Case DUT
                 Case "REV2"
-                    strResponses(intReg) = WriteRegisterSVGA(10, Hex2Dec("14"))
-                    strResponses(intReg) = WriteRegisterSVGA(9, Hex2Dec("40"))
+                    WriteRegisterSVGA(10, Hex2Dec("14"))
+                    WriteRegisterSVGA(9, Hex2Dec("40"))
                 Case "3D"
-                    strResponses(intReg) = WriteRegisterSVGA(10, Hex2Dec("12"))
-                    strResponses(intReg) = WriteRegisterSVGA(9, Hex2Dec("40"))
+                    WriteRegisterSVGA(10, Hex2Dec("12"))
+                    WriteRegisterSVGA(9, Hex2Dec("40"))
 
                 Case "VGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("00"))
+                    WriteRegister(2, Hex2Dec("00"))
                 Case "SXGA"
-                    strResponses(intReg) = WriteRegisterSXGA(2, Hex2Dec("00"))
+                    WriteRegisterSXGA(2, Hex2Dec("00"))
                 Case "WUXGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("00"))
+                    WriteRegister(2, Hex2Dec("00"))
                 Case "XGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("00"))
+                    WriteRegister(2, Hex2Dec("00"))
                 Case "SXGA096"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("00"))
+                    WriteRegister(2, Hex2Dec("00"))
 
 
                 Case "DSVGA"
-                    strResponses(intReg) = WriteRegister(2, Hex2Dec("00"))
+                    WriteRegister(2, Hex2Dec("00"))
 
 
             End Select
@@ -349,7 +343,6 @@ Partial Public Class frmMain
     Private Sub btnOpenDefaultsFile_Click(sender As Object, e As EventArgs) Handles btnOpenFile.Click
 
         Dim strPath As String
-        strPath = ""
         ' One defaults file per DUT name, kept next to the executable.
         strPath = Application.StartupPath & "\" & DUT & ".txt"
 
@@ -393,7 +386,6 @@ Partial Public Class frmMain
         End If
 
         Dim strPath As String
-        strPath = ""
         strPath = Application.StartupPath & "\" & DUT & ".txt"
 
 
@@ -439,7 +431,7 @@ Partial Public Class frmMain
         Loop
 
         With SerialPort1
-            Add_HByte = CByte(0)
+            Add_HByte = 0
 
 
             ' Both buffers are cleared so the address bytes are not mixed with pending traffic.
@@ -642,8 +634,7 @@ Partial Public Class frmMain
         ' A single character at position 6 is returned; RxString must therefore be at least 7
         ' characters long or ToCharArray throws.
         OutString = RxString.ToCharArray(6, 1)
-        Dim temp As String = New String(OutString)
-        WriteLUT_GC = temp
+        WriteLUT_GC = New String(OutString)
 
         'clean up before exting
         SerialTransmissionFlag = False
@@ -723,8 +714,7 @@ Partial Public Class frmMain
 
         Dim OutString(1) As Char
         OutString = RxString.ToCharArray(6, 1)
-        Dim temp As String = New String(OutString)
-        WriteLUTvalue = temp
+        WriteLUTvalue = New String(OutString)
 
         'clean up before exting
         SerialTransmissionFlag = False
@@ -759,11 +749,9 @@ Partial Public Class frmMain
         Dim Add_LByte As Byte
         Dim Add_MByte As Byte
         Dim Add_HByte As Byte
-        Dim Data_Byte As Byte
-        Dim Data(1) As Byte
         Dim add(3) As Byte
         Dim i As Long
-        Dim Command_str, sAdd As String
+        Dim sAdd As String
         Dim Tel_count As Integer
         Dim ReadAddr As Boolean
 
@@ -785,8 +773,6 @@ Partial Public Class frmMain
         ' The loop is inclusive, so with step 64 it visits 1025 addresses, the last being 65536.
         MEM_END = 65536
 
-        Command_str = Nothing
-
         ' Stale input is dropped so bootloader replies are not mixed with earlier traffic.
         SerialPort1.DiscardInBuffer()
 
@@ -805,16 +791,14 @@ Partial Public Class frmMain
 
                     With SerialPort1
 
-                        Command_str = Nothing
-
                         sAdd = Hex(i)
                         Do Until Len(sAdd) >= 6
                             sAdd = "0" & sAdd
                         Loop
                         ' Split address and place in to 3 bytes
-                        Add_HByte = CByte(0)
-                        Add_MByte = CByte(0)
-                        Add_LByte = CByte(0)
+                        Add_HByte = 0
+                        Add_MByte = 0
+                        Add_LByte = 0
 
                         ' 65536 is sent as H = 1 with M and L left at 0.
                         If (i > 65535) Then
@@ -823,8 +807,7 @@ Partial Public Class frmMain
                             If (i > 255) Then
                                 ' For i above 255, e.g. i = 320 gives M = 1, L = 64.
                                 Add_MByte = CByte(Math.Truncate(i / 256))
-                                Data_Byte = CByte((i - (Add_MByte * 256)))
-                                Add_LByte = Data_Byte
+                                Add_LByte = CByte(i - (Add_MByte * 256))
                             Else
                                 Add_LByte = CByte(i)
                             End If

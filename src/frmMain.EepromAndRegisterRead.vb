@@ -44,7 +44,7 @@ Partial Public Class frmMain
         For address = 0 To 147
             ' Address 0 is read once more here and the result discarded, before the read on the
             ' next line that is kept.
-            If (address = 0) Then Chr(ReadOLEDSerial(address))
+            If (address = 0) Then ReadOLEDSerial(address)
             If address < 5 Then
                 RegisterString = Chr(ReadOLEDSerial(address))
                 txtNumSerial.Text &= RegisterString
@@ -92,7 +92,7 @@ Partial Public Class frmMain
                 ' The odd address holds the high byte, kept in tempByte until the even address
                 ' after it supplies the low byte, e.g. 04 then 00 gives 4 * 256 + 0 = 1024.
                 If (address Mod 2 = 1) Then ' for odd numbered registers (even indexed)
-                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(address)))
+                    tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                     eepromValues(address) = CStr(tempByte)
                 Else
                     RegisterString = ReadOLEDEEPROM(address)
@@ -118,7 +118,7 @@ Partial Public Class frmMain
                     gammaArrayIndex += 1
                     eepromValues(address) = RegisterString
                 Else
-                    tempByte = CStr(Hex2Dec(ReadOLEDEEPROM(address)))
+                    tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                     eepromValues(address) = CStr(tempByte)
                 End If
                 vgnArrayIndex += 1
@@ -126,27 +126,27 @@ Partial Public Class frmMain
             End If
 
             If (address = 137) Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & " MONTH: " & CStr(tempByte) & ",  " & vbCr & vbLf
             ElseIf address = 138 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & "  DAY: " & CStr(tempByte) & ",  " & vbCr & vbLf
             ElseIf address > 138 And address < 141 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & "  YEAR: " & CStr(tempByte) & ",  " & vbCr & vbLf
             ElseIf address > 141 And address < 144 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & "  SLOPE: " & CStr(tempByte) & ",  " & vbCr & vbLf
             ElseIf address = 144 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
             ElseIf address = 145 Then
-                tempByte = CInt(Hex2Dec(ReadOLEDEEPROM(address)))
+                tempByte = Hex2Dec(ReadOLEDEEPROM(address))
                 eepromValues(address) = CStr(tempByte)
                 Msgs.Text &= address & "  INTERCEPT: " & CStr(tempByte) & ",  " & vbCr & vbLf
             End If
@@ -383,7 +383,7 @@ Partial Public Class frmMain
             ByteArray(4) = 0
             ' For 1024 the high byte is Fix(1024 / 256) = 4 and the low byte 1024 Mod 256 = 0; a
             ' value above 65535 gives a high byte over 255, which does not fit in a Byte.
-            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(boxIndex).Text) / 256))
+            ByteArray(5) = Fix(Val(txtBoxVGNArray(boxIndex).Text) / 256)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -403,7 +403,7 @@ Partial Public Class frmMain
             ByteArray(2) = Asc("1")
             ByteArray(3) = address + 1
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxVGNArray(boxIndex).Text) Mod 256))
+            ByteArray(5) = Fix(Val(txtBoxVGNArray(boxIndex).Text) Mod 256)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -428,7 +428,7 @@ Partial Public Class frmMain
             ByteArray(2) = AscW("1")
             ByteArray(3) = address
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(boxIndex).Text) / 256))
+            ByteArray(5) = Fix(Val(txtBoxGammaArray(boxIndex).Text) / 256)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13
@@ -448,7 +448,7 @@ Partial Public Class frmMain
             ByteArray(2) = AscW("1")
             ByteArray(3) = address + 1
             ByteArray(4) = 0
-            ByteArray(5) = CStr(Fix(Val(txtBoxGammaArray(boxIndex).Text) Mod 256))
+            ByteArray(5) = Fix(Val(txtBoxGammaArray(boxIndex).Text) Mod 256)
             ByteArray(6) = 0
             ByteArray(7) = 10
             ByteArray(8) = 13

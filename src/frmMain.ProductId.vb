@@ -245,15 +245,13 @@ Partial Public Class frmMain
         Loop Until RxString.Contains("0A 0D") ' //Wait to receive <CR><LF> 0A 0D
 
         '//############### RETRIEVE VALUE ################
-        Dim SubString As String
         Dim SubStringArray(1) As Char
         ' Takes the two characters at index 6. If each byte is logged as two hex digits and a
         ' space, that is the third byte of the reply. A reply shorter than 8 characters makes
         ' ToCharArray throw ArgumentOutOfRangeException.
         SubStringArray = RxString.ToCharArray(6, 2) 'reading 2 characters of RxString starting at pos 6
-        SubString = New String(SubStringArray)
 
-        Return SubString
+        Return New String(SubStringArray)
     End Function
     Function ReadEESmall(ByVal reg As Integer) As String
         Dim txdat(8) As Byte
@@ -292,12 +290,10 @@ Partial Public Class frmMain
         Loop Until RxString.Contains("0A 0D") ' //Wait to receive <CR><LF> 0A 0D
 
         '//############### RETRIEVE VALUE AND CONVERT TO DEC ################
-        Dim SubString As String
         Dim SubStringArray(1) As Char
         SubStringArray = RxString.ToCharArray(6, 2) 'reading 2 characters of RxString starting at pos 6
-        SubString = New String(SubStringArray)
 
-        Return Hex2Dec(SubString)
+        Return Hex2Dec(New String(SubStringArray))
     End Function
     Function ReadEELarge(ByVal reg As Integer) As String
         Dim txdat(8) As Byte
@@ -341,12 +337,10 @@ Partial Public Class frmMain
         Loop Until RxString.Contains("0A 0D") ' //Wait to receive <CR><LF> 0A 0D
 
         '//############### RETRIEVE VALUE AND CONVERT TO DEC ################
-        Dim SubString As String
         Dim SubStringArray(1) As Char
         SubStringArray = RxString.ToCharArray(6, 2) 'reading 2 characters of RxString starting at pos 6
-        SubString = New String(SubStringArray)
 
-        Return Hex2Dec(SubString)
+        Return Hex2Dec(New String(SubStringArray))
     End Function
     Function WriteEESmall(ByVal eeloc As Integer, ByVal eeval As Integer) As String
         Dim txdat(8) As Byte

@@ -79,11 +79,9 @@ Partial Public Class frmMain
         Loop
 
         Dim tempbyte(1) As Char
-        Dim tempString As String
         tempbyte = RxString.ToCharArray(0, 2)
-        tempString = New String(tempbyte)
 
-        ReadRegisterSXGA = tempString
+        ReadRegisterSXGA = New String(tempbyte)
 
         SerialTransmissionFlag = False
 
@@ -141,13 +139,10 @@ Partial Public Class frmMain
         Loop
 
         Dim tempbyte1(1), tempbyte2(1) As Char
-        Dim tempstring1, tempstring2 As String
         tempbyte1 = RxString.ToCharArray(0, 2)
-        tempstring1 = New String(tempbyte1)
         tempbyte2 = RxString.ToCharArray(3, 2)
-        tempstring2 = New String(tempbyte2)
 
-        ReadGammaRegisterSXGA = Hex2Dec(tempstring1) * 256 + Hex2Dec(tempstring2)
+        ReadGammaRegisterSXGA = Hex2Dec(New String(tempbyte1)) * 256 + Hex2Dec(New String(tempbyte2))
 
         SerialTransmissionFlag = False
 
@@ -205,11 +200,9 @@ Partial Public Class frmMain
 
 
         Dim tempbyte(1) As Char
-        Dim tempString As String
         tempbyte = RxString.ToCharArray(0, 2)
-        tempString = New String(tempbyte)
 
-        ReadFPGARegisterSXGA = tempString
+        ReadFPGARegisterSXGA = New String(tempbyte)
 
         SerialTransmissionFlag = False
 
@@ -275,8 +268,6 @@ Partial Public Class frmMain
         ExpectedByteCount = 7               'Expect 7 bytes from serial port
 
         Dim bytestosend(9) As Byte
-        Dim RxByte As String
-        Dim returnByte(1) As Char
 
         If (SerialPort1.IsOpen = False) Then SerialPort1.Open()
 
@@ -308,10 +299,6 @@ Partial Public Class frmMain
             End If
         Loop
 
-
-        returnByte = RxString.ToCharArray(6, 2)
-        RxByte = New String(returnByte)
-
         EnableBtns()
         SerialTransmissionFlag = False      'Re-Enable serial data sent by ImgDown
     End Sub
@@ -327,8 +314,6 @@ Partial Public Class frmMain
         ExpectedByteCount = 7               'Expect 7 bytes from serial port
 
         Dim bytestosend(9) As Byte
-        Dim RxByte As String                ' The byte that is read from serial port.
-        Dim returnByte(1) As Char           ' Make the RxString a char array
 
         If (SerialPort1.IsOpen = False) Then SerialPort1.Open()
 
@@ -356,11 +341,6 @@ Partial Public Class frmMain
             End If
         Loop
 
-
-        'Get Return String
-        returnByte = RxString.ToCharArray(6, 2)
-        RxByte = New String(returnByte)
-
         EnableBtns()
         SerialTransmissionFlag = False      'Re-Enable serial data sent by ImgDown
     End Sub
@@ -373,7 +353,6 @@ Partial Public Class frmMain
         'Send Color CGrid command to Laser Dowm video generator for setting the SVGA EVM to Color CGrid
 
         Dim bytesToSend(8) As Char
-        Dim BytesToSendString As String
 
         bytesToSend(0) = "C"c
         bytesToSend(1) = "R"c
@@ -386,8 +365,7 @@ Partial Public Class frmMain
         bytesToSend(8) = Chr(0)
 
         ' Send <C><R><O><05>+<CR><LF> to set SVGA EVM to CGrid
-        BytesToSendString = New String(bytesToSend)
-        SerialPort1.Write(BytesToSendString)
+        SerialPort1.Write(New String(bytesToSend))
 
         ' Send done, re-enable serial data sent by ImgDown
         SerialTransmissionFlag = False
@@ -799,13 +777,13 @@ Partial Public Class frmMain
         Dim response As String
         txtBoxVGNArray(0).Text = "0"
 
-        response = WriteRegister(&HD, 0)
+        WriteRegister(&HD, 0)
         For x = 0 To 7
-            response = WriteRegister(&HD, x)
+            WriteRegister(&HD, x)
             Thread.Sleep(100)
             Application.DoEvents()
             If (x = 0) Then
-                response = ReadVGNRegister(x)
+                ReadVGNRegister(x)
                 Thread.Sleep(100)
             End If
             response = ReadVGNRegister(x)
@@ -941,7 +919,7 @@ Partial Public Class frmMain
     Private Sub btnSetSystemGamma_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSetSystemGamma.Click
         If (SerialPort1.IsOpen = False) Then SerialPort1.Open()
         WriteSystemGamma()
-        btnUpdateLUT_Click(0, Nothing)
+        btnUpdateLUT_Click(Nothing, Nothing)
         btnReadRedGamma_Click(Nothing, Nothing)
         btnGammaRead_Click(Nothing, Nothing)
         btnReadBlueGamma_Click(Nothing, Nothing)

@@ -128,8 +128,6 @@ Partial Public Class frmMain
     Private Function ReadRegister(ByVal RegAddr As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
-        Dim RecString As String
 
         If SerialTransmissionFlag = True Then Return ""
         ' The address goes into a single Byte of the frame, so a value above &HFF would overflow
@@ -168,14 +166,10 @@ Partial Public Class frmMain
             End If
         Loop
         Dim MSB(1) As Char
-        Dim LSB(1) As Char
         ' Needs at least eight characters in RxString; a shorter reply that still contains "0A 0D"
         ' makes ToCharArray throw ArgumentOutOfRangeException.
         MSB = RxString.ToCharArray(6, 2)
-        LSB = RxString.ToCharArray(9, 2)
-        hexStr = New String(MSB)
-        RecString = New String(LSB)
-        ReadRegister = hexStr
+        ReadRegister = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -186,7 +180,6 @@ Partial Public Class frmMain
     Private Function ReadRegisterXGA(ByVal RegAddr As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -219,8 +212,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
-        hexStr = New String(MSB)
-        ReadRegisterXGA = hexStr
+        ReadRegisterXGA = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -230,7 +222,6 @@ Partial Public Class frmMain
     Private Function ReadFPGARegister(ByVal RegAddr As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -261,8 +252,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
-        hexStr = New String(MSB)
-        ReadFPGARegister = hexStr
+        ReadFPGARegister = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -273,8 +263,6 @@ Partial Public Class frmMain
     Private Function ReadVGNRegister(ByVal RegAddr As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
-        Dim RecString As String
 
         If SerialTransmissionFlag = True Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -307,9 +295,7 @@ Partial Public Class frmMain
         Dim LSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
         LSB = RxString.ToCharArray(9, 2)
-        hexStr = New String(MSB)
-        RecString = New String(LSB)
-        ReadVGNRegister = Hex2Dec(RecString) + Hex2Dec(hexStr) * 256
+        ReadVGNRegister = Hex2Dec(New String(LSB)) + Hex2Dec(New String(MSB)) * 256
         SerialTransmissionFlag = False
     End Function
 
@@ -319,8 +305,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Function ReadGammaRegister(ByVal RegAddr As Integer, tbl As Byte) As String
         Dim txByte1(9) As Byte
-        Dim hexStr As String
-        Dim RecString As String
 
         If SerialTransmissionFlag = True Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -355,10 +339,7 @@ Partial Public Class frmMain
         MSB = RxString.ToCharArray(6, 2)
         LSB = RxString.ToCharArray(9, 2)
 
-        hexStr = New String(MSB)
-        RecString = New String(LSB)
-
-        ReadGammaRegister = Hex2Dec(hexStr) + Hex2Dec(RecString) * 256
+        ReadGammaRegister = Hex2Dec(New String(MSB)) + Hex2Dec(New String(LSB)) * 256
         SerialTransmissionFlag = False
     End Function
 
@@ -368,7 +349,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub ReadSystemGamma()
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Exit Sub
         SerialTransmissionFlag = True
@@ -399,8 +379,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
-        hexStr = New String(MSB)
-        txtSystemGamma.Text = Hex2Dec(hexStr) / 100
+        txtSystemGamma.Text = Hex2Dec(New String(MSB)) / 100
         SerialTransmissionFlag = False
     End Sub
 
@@ -409,7 +388,6 @@ Partial Public Class frmMain
     ''' </summary>
     Private Sub WriteSystemGamma()
         Dim txByte1(9) As Byte
-        Dim hexStr As String
         Dim dataVal As Integer
 
         If SerialTransmissionFlag = True Then Exit Sub
@@ -454,10 +432,6 @@ Partial Public Class frmMain
 
             EnableBtns()
         Loop
-        Dim MSB(1) As Char
-        MSB = RxString.ToCharArray(6, 2)
-
-        hexStr = New String(MSB)
         SerialTransmissionFlag = False
     End Sub
     ''' <summary>
@@ -467,7 +441,6 @@ Partial Public Class frmMain
     Private Function ReadOLEDEEPROM(ByVal RegAddr As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return ""
         SerialTransmissionFlag = True
@@ -500,8 +473,7 @@ Partial Public Class frmMain
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
 
-        hexStr = New String(MSB)
-        ReadOLEDEEPROM = hexStr
+        ReadOLEDEEPROM = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -513,7 +485,6 @@ Partial Public Class frmMain
     Private Function ReadOLEDEEPROMSXGA(ByVal RegAddr As Integer) As String
 
         Dim txByte1(1) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -544,8 +515,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(0, 2)
-        hexStr = New String(MSB)
-        ReadOLEDEEPROMSXGA = hexStr
+        ReadOLEDEEPROMSXGA = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -556,7 +526,6 @@ Partial Public Class frmMain
     Private Function ReadOLEDSerial(ByVal RegAddr As Integer) As Byte
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return 0
         SerialTransmissionFlag = True
@@ -589,8 +558,7 @@ Partial Public Class frmMain
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
 
-        hexStr = New String(MSB)
-        ReadOLEDSerial = Hex2Dec(hexStr)
+        ReadOLEDSerial = Hex2Dec(New String(MSB))
         SerialTransmissionFlag = False
     End Function
     ''' <summary>
@@ -600,7 +568,6 @@ Partial Public Class frmMain
     Private Function ReadOLEDSerialSXGA(ByVal RegAddr As Integer) As Byte
 
         Dim txByte1(1) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return 0
         If RegAddr > &HFF Or RegAddr < 0 Then Return 0
@@ -631,8 +598,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(0, 2)
-        hexStr = New String(MSB)
-        ReadOLEDSerialSXGA = Hex2Dec(hexStr)
+        ReadOLEDSerialSXGA = Hex2Dec(New String(MSB))
         SerialTransmissionFlag = False
     End Function
 
@@ -643,7 +609,6 @@ Partial Public Class frmMain
     Private Function WriteRegister(ByVal RegAddr As Integer, ByVal data As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
 
         If SerialTransmissionFlag = True Then Return ""
         If data > &HFF Or data < 0 Then Return ""
@@ -679,8 +644,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(9, 2)
-        hexStr = New String(MSB)
-        WriteRegister = hexStr
+        WriteRegister = New String(MSB)
         SerialTransmissionFlag = False
     End Function
     ''' <summary>
@@ -689,7 +653,6 @@ Partial Public Class frmMain
     Private Function WriteRegisterXGA(ByVal RegAddr As Integer, ByVal data As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
         If SerialTransmissionFlag = True Then Return ""
         If data > &HFF Or data < 0 Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -720,8 +683,7 @@ Partial Public Class frmMain
         Loop
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(9, 2)
-        hexStr = New String(MSB)
-        WriteRegisterXGA = hexStr
+        WriteRegisterXGA = New String(MSB)
         SerialTransmissionFlag = False
     End Function
     ''' <summary>
@@ -730,7 +692,6 @@ Partial Public Class frmMain
     Private Function WriteFPGARegister(ByVal RegAddr As Integer, ByVal data As Integer) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
         If SerialTransmissionFlag = True Then Return ""
         If data > &HFF Or data < 0 Then Return ""
         If RegAddr > &HFF Or RegAddr < 0 Then Return ""
@@ -762,8 +723,7 @@ Partial Public Class frmMain
 
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
-        hexStr = New String(MSB)
-        WriteFPGARegister = hexStr
+        WriteFPGARegister = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 
@@ -775,7 +735,6 @@ Partial Public Class frmMain
     Private Function WriteGammaRegister(ByVal RegAddr As Byte, ByVal data1 As Byte, ByVal data2 As Byte, tbl As Byte) As String
 
         Dim txByte1(9) As Byte
-        Dim hexStr As String
         If SerialTransmissionFlag = True Then Return ""
         If data1 > &HFF Then Return ""
         If data2 > &HFF Then Return ""
@@ -811,10 +770,7 @@ Partial Public Class frmMain
         Dim MSB(1) As Char
         MSB = RxString.ToCharArray(6, 2)
 
-
-        hexStr = New String(MSB)
-
-        WriteGammaRegister = hexStr
+        WriteGammaRegister = New String(MSB)
         SerialTransmissionFlag = False
     End Function
 

@@ -266,7 +266,6 @@ Partial Public Class frmMain
 
     Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
 
-        Dim OLEDID As String
         Dim I, SerialHexMSB, SerialHexLSB As Integer
 
         ' Only indexes 0 to 25 are filled by the loop below.
@@ -274,7 +273,7 @@ Partial Public Class frmMain
 
         For I = 0 To 25
 
-            OLEDID = WriteRegister(44, I)
+            WriteRegister(44, I)
             txtBoxChangeBackColor(44)
             Application.DoEvents()
 
@@ -285,7 +284,7 @@ Partial Public Class frmMain
             txtBoxChangeBackColor(46)
 
             ' MSB and LSB form one 16-bit value; for example, MSB 0x01 and LSB 0x2C give 300.
-            SerialIntArray(I) = Val(SerialHexMSB) * 256 + Val(SerialHexLSB)
+            SerialIntArray(I) = SerialHexMSB * 256 + SerialHexLSB
 
             txtSoftMesg.Text = txtSoftMesg.Text & SerialIntArray(I) & vbCrLf
 
@@ -311,19 +310,15 @@ Partial Public Class frmMain
                 ' decimal digit throws here.
                 txtBoxGammaArray(I).Text = LSet(DefaultLUT(I), 1) * 256
                 txtBoxGammaArray(I).Text = txtBoxGammaArray(I).Text + Hex2Dec(Mid(DefaultLUT(I), 2, 2))
-                Dim c As String
-                c = txtBoxGammaArray(I).Text
                 ' The red and blue columns always mirror the value just placed in the main gamma
                 ' box.
-                RedGammaArray(I).Text = c
-                BlueGammaArray(I).Text = c
+                RedGammaArray(I).Text = txtBoxGammaArray(I).Text
+                BlueGammaArray(I).Text = txtBoxGammaArray(I).Text
 
             Else
                 txtBoxGammaArray(I).Text = Hex2Dec(DefaultLUT(I))
-                Dim c As String
-                c = txtBoxGammaArray(I).Text
-                RedGammaArray(I).Text = c
-                BlueGammaArray(I).Text = c
+                RedGammaArray(I).Text = txtBoxGammaArray(I).Text
+                BlueGammaArray(I).Text = txtBoxGammaArray(I).Text
 
             End If
             Application.DoEvents()
@@ -332,15 +327,14 @@ Partial Public Class frmMain
     End Sub
 
     Private Function GetUserName() As String
-        Dim buffer As String, status As Integer, result As String
+        Dim buffer As String
         buffer = New String(CChar(" "), 50)
         ' This two-argument call binds to the advapi32 declaration, not to this parameterless
         ' function of the same name; they differ only in signature.
-        status = GetUserName(buffer, 50)
+        GetUserName(buffer, 50)
         ' The name ends at the first null character. If the buffer holds none, IndexOf returns -1
         ' and Substring throws.
-        result = buffer.Substring(0, buffer.IndexOf(CChar(vbNullChar)))
-        Return result
+        Return buffer.Substring(0, buffer.IndexOf(CChar(vbNullChar)))
     End Function
 
     Private Sub PollAvailableSerialPorts()
@@ -689,7 +683,7 @@ Partial Public Class frmMain
     End Sub
 
     Private Sub ReceivedByte(ByVal text As String)
-        rtbReceived.Text = text.ToString
+        rtbReceived.Text = text
     End Sub
 
     ' This method demonstrates a pattern for making thread-safe
