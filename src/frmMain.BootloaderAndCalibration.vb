@@ -1264,7 +1264,7 @@ L3:
 
         ' The split is on CR alone, so with CRLF line ends every line after the first begins with
         ' LF, and Trim removes it.
-        SplitCFArray = ReadBuffer.Split(Chr(13))
+        SplitCFArray = ReadBuffer.Split(CChar(vbCr))
 
         ' Exactly 18 values are kept, entries 0 to 17, and CFArray must hold at least that many.
         For j = 0 To 17

@@ -364,7 +364,7 @@ Partial Public Class frmMain
         Dim i As Integer = 0
         ' Exactly entries 0 to 66 are read; a file with fewer lines throws
         ' IndexOutOfRangeException.
-        For i = 0 To 66
+        For i = 0 To RegistersCount
 
             txtBoxArray(i).Text = d(i).Trim
 
@@ -392,7 +392,7 @@ Partial Public Class frmMain
         Dim strRegisters As String = ""
 
         Dim i As Integer = 0
-        For i = 0 To 66
+        For i = 0 To RegistersCount
             strRegisters = strRegisters & txtBoxArray(i).Text & vbCrLf
             Thread.Sleep(1)
             Application.DoEvents()

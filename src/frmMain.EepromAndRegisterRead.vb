@@ -191,7 +191,7 @@ Partial Public Class frmMain
         ElseIf lastcolor Then
             txtBoxArray(i).BackColor = Color.GreenYellow
         End If
-        If i = 66 Then
+        If i = RegistersCount Then
             If Not lastcolor Then
                 lastcolor = True
             Else

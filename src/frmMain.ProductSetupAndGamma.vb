@@ -676,7 +676,7 @@ Partial Public Class frmMain
         If (IsProductSelected() = False) Then Exit Sub
 
         Dim x As Integer
-        For x = 0 To 66
+        For x = 0 To RegistersCount
             lblArray(x).Text += DefaultRegNames(x)
             Application.DoEvents()
         Next x
