@@ -370,8 +370,6 @@ Partial Public Class frmMain
         Dim i As Integer
         Dim Connected As Boolean
         Dim BootString As String
-        Dim ByteBuffer(1) As Byte
-        Dim AckBuffer(1) As Byte
 
         If SerialPort1.IsOpen = True Then
             SerialPort1.Close()

@@ -131,8 +131,6 @@ Partial Public Class frmMain
 
         Dim SerialArray As String() = New String(256) {}
         Dim cA As Integer
-        Dim cFirstSerial As Integer = 0
-        Dim cLastSerial As Integer = 0
 
         ' Open throws if the port is missing or already in use, and nothing here catches the
         ' exception.
